@@ -44,6 +44,90 @@ Partial Public Class Form1
     End Function
 
     ''' <summary>
+    ''' True when the program's own update server answers a short request; an HTTP error status is
+    ''' an answer too. Without an answer within 5 s it is False.
+    ''' </summary>
+    Private Function TestInternetConnection() As Boolean
+        Try
+            Dim request As Net.WebRequest = Net.WebRequest.Create(ServerURL)
+            request.Method = "HEAD"
+            request.Timeout = 5000
+            Try
+                request.GetResponse().Close()
+            Catch ex As Net.WebException When ex.Response IsNot Nothing
+                ex.Response.Close()
+            End Try
+            Return True
+        Catch ex As Exception
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & ControlChars.NewLine & "[TestInternetConnection]" & ControlChars.NewLine & ex.Message & ControlChars.NewLine & "[/TestInternetConnection]" & ControlChars.NewLine, True)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' True when the update server holds the file; a missing file or no answer is False.
+    ''' </summary>
+    Private Function ServerFileExists(file As String) As Boolean
+        Try
+            Dim request As Net.WebRequest = Net.WebRequest.Create(ServerURL & file)
+            request.Method = "HEAD"
+            request.Timeout = 10000
+            request.GetResponse().Close()
+            Return True
+        Catch ex As Exception
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & ControlChars.NewLine & "[ServerFileExists] " & file & ControlChars.NewLine & ex.Message & ControlChars.NewLine & "[/ServerFileExists]" & ControlChars.NewLine, True)
+            Return False
+        End Try
+    End Function
+
+    Private Function MsgFileExists() As Boolean
+        Return ServerFileExists("MSG/MSG.rtf")
+    End Function
+
+    Private Function MsgVersionFileExists() As Boolean
+        Return ServerFileExists("MSG/MSG_Version.txt")
+    End Function
+
+    ''' <summary>
+    ''' The message version the server holds now, read by NewMSG and taken over by LogMSGDownload.
+    ''' </summary>
+    Private ServerMsgVersion As String = ""
+
+    ''' <summary>
+    ''' True when the server's message version differs from the one shown in Label_MSG_Version.
+    ''' </summary>
+    Private Function NewMSG() As Boolean
+        Try
+            ServerMsgVersion = web.DownloadString(ServerURL & "MSG/MSG_Version.txt").Trim()
+            Return ServerMsgVersion <> Label_MSG_Version.Text
+        Catch ex As Exception
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & ControlChars.NewLine & "[NewMSG]" & ControlChars.NewLine & ex.Message & ControlChars.NewLine & "[/NewMSG]" & ControlChars.NewLine, True)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Takes the server's version into Label_MSG_Version and keeps it in the CFG, so the same
+    ''' message is not fetched again.
+    ''' </summary>
+    Private Function LogMSGDownload() As Boolean
+        Try
+            If ServerMsgVersion <> "" Then Label_MSG_Version.Text = ServerMsgVersion
+            If Save_CFG() = True Then
+            End If
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[LogMSGDownload] " & Label_MSG_Version.Text & " [/LogMSGDownload]" & ControlChars.NewLine, True)
+            Return True
+        Catch ex As Exception
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & ControlChars.NewLine & "[LogMSGDownload]" & ControlChars.NewLine & ex.Message & ControlChars.NewLine & "[/LogMSGDownload]" & ControlChars.NewLine, True)
+            Return False
+        End Try
+    End Function
+
+    Private Function LocalMsgFileExists() As Boolean
+        Return File.Exists(appPath & "\LANDANIX-CH-Taskbar\MSG.rtf")
+    End Function
+
+    ''' <summary>
     ''' Hourly message refresh. Each step must return True before the next one runs, and any False
     ''' quietly ends the tick until the next one. When NewMSG reports nothing new, the local copy is
     ''' shown if it exists. Otherwise it is downloaded anyway, so a missing local file is replaced
@@ -180,9 +264,9 @@ Partial Public Class Form1
     Private Sub cmdSRStart_Click(sender As Object, e As EventArgs) Handles cmdSRStart.Click
 
         ' A checked TS_CheckBox skips the running-instance check, so another copy can be started.
-        ' Otherwise an existing process named "Sr" (the name without .exe) blocks the start.
+        ' Otherwise an existing process named "LANDANIX" (the name without .exe) blocks the start.
         If TS_CheckBox.Checked = False Then
-            Dim ProcSr As Process() = Process.GetProcessesByName("Sr")
+            Dim ProcSr As Process() = Process.GetProcessesByName("LANDANIX")
             If ProcSr.Count > 0 Then
                 ' StartSR is a field, and every path assigns it before it is read below.
                 StartSR = False

@@ -16,12 +16,12 @@ Partial Public Class Form1
             ' The log line is written whether or not Save_CFG succeeds.
             If Save_CFG() Then
             End If
-            My.Computer.FileSystem.WriteAllText(Variables.appPath & "\SR-CH-Taskbar\SR-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[NurEigeneFiliale] TRUE [/NurEigeneFiliale]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[NurEigeneFiliale] TRUE [/NurEigeneFiliale]" & vbNewLine, True)
         Else
             Nur_Eigene_Filiale_CheckBox.Checked = False
             If Save_CFG() Then
             End If
-            My.Computer.FileSystem.WriteAllText(Variables.appPath & "\SR-CH-Taskbar\SR-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[NurEigeneFiliale] FALSE [/NurEigeneFiliale]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[NurEigeneFiliale] FALSE [/NurEigeneFiliale]" & vbNewLine, True)
         End If
     End Sub
 
@@ -31,7 +31,7 @@ Partial Public Class Form1
     End Sub
 
     Private Function BackupSQL() As Boolean
-        My.Computer.FileSystem.WriteAllText(Variables.appPath & "\SR-CH-Taskbar\SR-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[BackUpSqlStart] " & "True" & " [/BackUpSqlStart]" & vbNewLine, True)
+        My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[BackUpSqlStart] " & "True" & " [/BackUpSqlStart]" & vbNewLine, True)
         Try
             Dim SR_DB As String = ""
             Dim lines As New List(Of String)
@@ -43,7 +43,7 @@ Partial Public Class Form1
             ' The default is written back into the text box, so later runs and the form show the
             ' path actually used.
             If PfadBackup_TextBox.Text = "" Then
-                PfadBackup_TextBox.Text = Variables.appPath & "\SR-CH-Taskbar\Backup"
+                PfadBackup_TextBox.Text = Variables.appPath & "\LANDANIX-CH-Taskbar\Backup"
             End If
             Dim Backup_DIR As String = PfadBackup_TextBox.Text & "\" & LicDIR & "\BackupDBs\"
             ' dbid 1 to 4 are the SQL Server system databases, so only user databases are listed.
@@ -117,18 +117,18 @@ Partial Public Class Form1
                     End Using
                 Catch ex As Exception
 
-                    My.Computer.FileSystem.WriteAllText(Variables.appPath & "\SR-CH-Taskbar\SR-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[BackUpSql] " & vbNewLine & "Try to Run: " & BAKCommand & vbNewLine & ex.Message & vbNewLine & "[/BackupSql]" & vbNewLine, True)
+                    My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[BackUpSql] " & vbNewLine & "Try to Run: " & BAKCommand & vbNewLine & ex.Message & vbNewLine & "[/BackupSql]" & vbNewLine, True)
 
                 End Try
             Next
             Backup_TextBox.Text = "SQL Backup Finish"
-            My.Computer.FileSystem.WriteAllText(Variables.appPath & "\SR-CH-Taskbar\SR-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[BackUpSqlStop] " & "True" & " [/BackUpSqlStop]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[BackUpSqlStop] " & "True" & " [/BackUpSqlStop]" & vbNewLine, True)
             ' Set only when the whole loop has run without an outer exception.
             Backup_SQL = 1
             Return True
         Catch ex As Exception
             Backup_TextBox.Text = "Error Backup SQL - See Log"
-            My.Computer.FileSystem.WriteAllText(Variables.appPath & "\SR-CH-Taskbar\SR-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[BackUpSql] " & vbNewLine & ex.Message & vbNewLine & "[/BackupSql]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[BackUpSql] " & vbNewLine & ex.Message & vbNewLine & "[/BackupSql]" & vbNewLine, True)
             Return False
         End Try
     End Function
@@ -145,7 +145,7 @@ Partial Public Class Form1
     Private Sub BackgroundWorker_BackupSQL_Completed(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker_BackupSQL.RunWorkerCompleted
 
         If BackgroundWorker_BackupSQL.IsBusy = True Or BackgroundWorker_BackupZIP.IsBusy Then
-            My.Computer.FileSystem.WriteAllText(Variables.appPath & "\SR-CH-Taskbar\SR-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[BackupSQL_Completed] " & "Allready Running" & " [/BackupSQL_Completed]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[BackupSQL_Completed] " & "Allready Running" & " [/BackupSQL_Completed]" & vbNewLine, True)
             Exit Sub
         Else
             ' The ZIP step starts only after the SQL worker finishes, and only if neither worker
@@ -212,14 +212,14 @@ Partial Public Class Form1
         DiskFreeSpace = Replace(rootPath & " " & DiskFreeSpace, "\", "")
         Backup_Disk = DiskFreeSpace
         'Add 50% to the Backup_SizeBytes
-        My.Computer.FileSystem.WriteAllText(Variables.appPath & "\SR-CH-Taskbar\SR-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[CheckDiskSpace4Backup] " & DiskFreeSpace & " / Space Required: " & Backup_Size & " [/CheckDiskSpace4Backup]" & vbNewLine, True)
+        My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[CheckDiskSpace4Backup] " & DiskFreeSpace & " / Space Required: " & Backup_Size & " [/CheckDiskSpace4Backup]" & vbNewLine, True)
         ' Free space must be at least 1.5 times the counted size, e.g. 2 GB of files need 3 GB
         ' free.
         If Backup_SizeBytes * 1.5 > DiskFreeSpaceBytes Then
-            My.Computer.FileSystem.WriteAllText(Variables.appPath & "\SR-CH-Taskbar\SR-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[CheckDiskSpace4Backup] " & "FALSE" & " [/CheckDiskSpace4Backup]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[CheckDiskSpace4Backup] " & "FALSE" & " [/CheckDiskSpace4Backup]" & vbNewLine, True)
             Return False
         Else
-            My.Computer.FileSystem.WriteAllText(Variables.appPath & "\SR-CH-Taskbar\SR-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[CheckDiskSpace4Backup] " & "TRUE" & " [/CheckDiskSpace4Backup]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[CheckDiskSpace4Backup] " & "TRUE" & " [/CheckDiskSpace4Backup]" & vbNewLine, True)
             Return True
         End If
     End Function

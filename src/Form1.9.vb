@@ -636,6 +636,48 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' The key of Encrypt and Decrypt. What was stored or sent with it reads back only with the
+    ''' same key.
+    ''' </summary>
+    Private Const CryptKey As String = "LANDANIX-CH-Taskbar"
+
+    Private Function CryptAlgorithm() As Aes
+        Dim algorithm As Aes = Aes.Create()
+        Using sha As SHA256 = SHA256.Create(), md5Hash As MD5 = MD5.Create()
+            algorithm.Key = sha.ComputeHash(System.Text.Encoding.UTF8.GetBytes(CryptKey))
+            algorithm.IV = md5Hash.ComputeHash(System.Text.Encoding.UTF8.GetBytes(CryptKey))
+        End Using
+        Return algorithm
+    End Function
+
+    ''' <summary>
+    ''' AES over the UTF-8 text, written as Base64, so it fits in the CFG and in a ticket.
+    ''' </summary>
+    Private Function Encrypt(text As String) As String
+        Using algorithm As Aes = CryptAlgorithm()
+            Dim data As Byte() = System.Text.Encoding.UTF8.GetBytes(text)
+            Return Convert.ToBase64String(algorithm.CreateEncryptor().TransformFinalBlock(data, 0, data.Length))
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' The reverse of Encrypt. An empty text stays empty; a text that Encrypt did not make is
+    ''' logged and gives "".
+    ''' </summary>
+    Private Function Decrypt(text As String) As String
+        If text = "" Then Return ""
+        Try
+            Using algorithm As Aes = CryptAlgorithm()
+                Dim data As Byte() = Convert.FromBase64String(text)
+                Return System.Text.Encoding.UTF8.GetString(algorithm.CreateDecryptor().TransformFinalBlock(data, 0, data.Length))
+            End Using
+        Catch ex As Exception
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\" & "LANDANIX-CH-Taskbar" & "-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[Decrypt] " & vbNewLine & ex.Message & vbNewLine & "[/Decrypt]" & vbNewLine, True)
+            Return ""
+        End Try
+    End Function
+
     Private Sub CheckBox_MailTeamwox_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_MailTeamwox.CheckedChanged
 
         ' The three mail checkboxes act as a radio group. Unchecking the last checked one
