@@ -261,6 +261,58 @@ Partial Public Class Form1
         End If
     End Sub
 
+    ''' <summary>
+    ''' The administrators' password, typed into Admin_TextBox on CFG.
+    ''' </summary>
+    Private Const AdminPassword As String = "<admin-password>"
+
+    ''' <summary>
+    ''' The admin password shows the controls hidden for administrators until the program closes.
+    ''' Admin_Timer then clears the box, so the password does not stay readable.
+    ''' </summary>
+    Private Sub Admin_TextBox_TextChanged(sender As Object, e As EventArgs) Handles Admin_TextBox.TextChanged
+        If Admin_TextBox.Text = AdminPassword Then
+            For Each AdminControl As Control In New Control() {Button_Encrypt, Button_Decrypt, Label_Encrypt, TextBox_Encrypt, Label_Decrypt, TextBox_Decrypt,
+                AutoSave_CheckBox, BackupAll_CheckBox, BackupStandard_CheckBox, AskDelete_CheckBox, BackUpNow_Button, Backup_TextBox,
+                Label_LastBackup, TextBox_LastBackup, Label_LastCheckTime, TextBox_LastCheckTime, Label_LastCheckMount10, TextBox_LastCheckMount10,
+                Label_LastCheckMSG, TextBox_LastCheckMSG, Button_SRD_Setup, Button_SRCH_TOOLS, Label_Reporter, cmdReporter,
+                CheckBox_MailTeamwox, CheckBox_MailGoogle, CheckBox_MailOwn, Label_MailHost, TextBox_MailHost, Label_MailPort, TextBox_MailPort,
+                Label_MailSSL, ComboBox_MailSSL, Label_MailUser, TextBox_MailUser, Label_MailPass, TextBox_MailPASS, Label_MailFrom, TextBox_MailFrom,
+                TaskbarSupportZentale_CheckBox, Label_PfadBackup, PfadBackup_TextBox, Lalbel_PfadReporterExe, Reporter_EXE_TextBox}
+                AdminControl.Visible = True
+            Next
+            Admin_Timer.Start()
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") + "[Admin] TRUE [/Admin]" + ControlChars.NewLine, True)
+        End If
+    End Sub
+
+    Private Sub Admin_Timer_Tick(sender As Object, e As EventArgs) Handles Admin_Timer.Tick
+        Admin_Timer.Stop()
+        Admin_TextBox.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Hourly update check: a newer version on the server fetches the update script, which
+    ''' StartNewVersion.Run starts.
+    ''' </summary>
+    Private Sub CheckUpdate_Timer_Tick(sender As Object, e As EventArgs) Handles CheckUpdate_Timer.Tick
+        ' As in CheckMessage_Timer_Tick, only the first tick uses the designer's interval.
+        CheckUpdate_Timer.Interval = 1000 * 60 * 60
+        If TestInternetConnection() = True Then
+            Try
+                Dim ServerVersion As String = web.DownloadString(ServerURL & "Version/Version.txt").Trim()
+                My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") + "[CheckUpdate] " + ServerVersion + " [/CheckUpdate]" + ControlChars.NewLine, True)
+                If New Version(ServerVersion) > New Version(Label_Version.Text) Then
+                    My.Computer.Network.DownloadFile(ServerURL & "Version/Update-SR-CH-Taskbar.bat", appPath & "\LANDANIX-CH-Taskbar\Update-SR-CH-Taskbar.bat", Nothing, Nothing, False, 10000, True)
+                    My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") + "[DownloadUpdate] TRUE [/DownloadUpdate]" + ControlChars.NewLine, True)
+                    StartNewVersion.Run()
+                End If
+            Catch ex As Exception
+                My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") + ControlChars.NewLine + "[CheckUpdate]" + ControlChars.NewLine + ex.Message + ControlChars.NewLine + "[/CheckUpdate]" + ControlChars.NewLine, True)
+            End Try
+        End If
+    End Sub
+
     Private Sub cmdSRStart_Click(sender As Object, e As EventArgs) Handles cmdSRStart.Click
 
         ' A checked TS_CheckBox skips the running-instance check, so another copy can be started.
@@ -356,6 +408,18 @@ Partial Public Class Form1
     End Sub
 
     Private Sub cmdReporter_Click(sender As Object, e As EventArgs) Handles cmdReporter.Click
+        Try
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") + "[cmdReporter] TRUE [/cmdReporter]" + ControlChars.NewLine, True)
+            Shell(Reporter_EXE_TextBox.Text, AppWinStyle.MinimizedFocus)
+        Catch ex As Exception
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") + ControlChars.NewLine + "[cmdReporter]" + ControlChars.NewLine + ex.Message + ControlChars.NewLine + "[/cmdReporter]" + ControlChars.NewLine, True)
+            If CheckBox_Franzoesisch.Checked = True Then
+                MsgBox("Reporter introuvable, vérifiez le chemin dans le CFG")
+            End If
+            If CheckBox_Deutsch.Checked = True Then
+                MsgBox("Reporter nicht gefunden werden bitte überprüfen sie den Pfad im CFG")
+            End If
+        End Try
     End Sub
 
     Private Sub cmdInspector_Click(sender As Object, e As EventArgs) Handles cmdInspector.Click
@@ -377,7 +441,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub cmdPriretroFlex_Click(sender As Object, e As EventArgs) Handles cmdPriretroFlex.Click
+    Private Sub cmdPriretroFlex_Click(sender As Object, e As EventArgs) Handles cmdPriretroFlex.Click, cmdIntersportFlex.Click
         If DowsnloadIFTP() = True Then
         End If
 

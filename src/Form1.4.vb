@@ -119,6 +119,31 @@ Partial Public Class Form1
         End Try
     End Function
     ''' <summary>
+    ''' TOOLS: uploads the chosen files to the FTP Upload folder of the CFG. The first failure ends
+    ''' the run; FTP_Upload_TextBox then says so and the log holds the error.
+    ''' </summary>
+    Private Sub FTP_Upload_Button_Click(sender As Object, e As EventArgs) Handles FTP_Upload_Button.Click
+        OpenFileDialog1.InitialDirectory = Application.StartupPath
+        OpenFileDialog1.Multiselect = True
+        If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            Dim count As Integer = 0
+            Try
+                For Each Datei As String In OpenFileDialog1.FileNames
+                    FTP_Upload_TextBox.Text = " Upload: " & Path.GetFileName(Datei)
+                    FTP_Upload_TextBox.Refresh()
+                    My.Computer.Network.UploadFile(Datei, Pfad_FTP_Upload_TextBox.Text & Path.GetFileName(Datei), User_FTP_Upload_TextBox.Text, Pass_FTP_Upload_TextBox.Text, False, 10000)
+                    My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[FTP_Upload] Uploaded: " & Datei & " [/FTP_Upload]" & vbNewLine, True)
+                    count += 1
+                Next
+                FTP_Upload_TextBox.Text = count.ToString & " Files Uploaded"
+            Catch ex As Exception
+                FTP_Upload_TextBox.Text = "Fehler - Siehe LOG"
+                My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[FTP_Upload]" & vbNewLine & ex.Message & vbNewLine & "[/FTP_Upload]" & vbNewLine, True)
+            End Try
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Makes sure the workbook exists, downloading it if absent. Fills sheet SQL_DATA with the
     ''' Buchung rows for the model ID and then the Artikel names, and saves and opens the workbook
     ''' only if both passes succeed. Logged failures still return True.

@@ -678,6 +678,17 @@ Partial Public Class Form1
         End Try
     End Function
 
+    ''' <summary>
+    ''' TOOLS: the encrypted password (such as the TeamViewer password of a ticket) as plain text.
+    ''' </summary>
+    Private Sub Button_Decrypt_Click(sender As Object, e As EventArgs) Handles Button_Decrypt.Click
+        TextBox_Decrypt.Text = Decrypt(TextBox_Encrypt.Text)
+    End Sub
+
+    Private Sub Button_Encrypt_Click(sender As Object, e As EventArgs) Handles Button_Encrypt.Click
+        TextBox_Encrypt.Text = Encrypt(TextBox_Decrypt.Text)
+    End Sub
+
     Private Sub CheckBox_MailTeamwox_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_MailTeamwox.CheckedChanged
 
         ' The three mail checkboxes act as a radio group. Unchecking the last checked one

@@ -37,6 +37,7 @@ Module Harness
         Variables.AppStart = False
         Dialogs.Messages.Clear()
         Dialogs.Answer = DialogResult.Yes
+        Dialogs.FileToChoose = Nothing
         Return app
     End Function
 
@@ -101,6 +102,8 @@ End Module
 Module Dialogs
     Public ReadOnly Messages As New List(Of String)
     Public Answer As DialogResult = DialogResult.Yes
+    ' What the next file dialog chooses; Nothing cancels it.
+    Public FileToChoose As String = Nothing
     Private ReadOnly Ticker As New Timer With {.Interval = 100}
 
     Public Sub Start()
@@ -119,6 +122,15 @@ Module Dialogs
                     Where(Function(f) f.FieldType Is GetType(String)).Select(Function(f) CStr(f.GetValue(form)))
                 Messages.Add(String.Join(" | ", texts))
                 form.DialogResult = Answer
+            ElseIf form.GetType().Name = "DialogForm" Then
+                Dim buttons = form.Controls.OfType(Of Button)()
+                If FileToChoose Is Nothing Then
+                    buttons.First(Function(b) b.Text = "Cancel").PerformClick()
+                Else
+                    form.Controls.OfType(Of ComboBox)().First().Text = FileToChoose
+                    FileToChoose = Nothing
+                    buttons.First(Function(b) b.Text = "Open").PerformClick()
+                End If
             End If
         Next
     End Sub
