@@ -127,7 +127,7 @@ Module Dialogs
                 If FileToChoose Is Nothing Then
                     buttons.First(Function(b) b.Text = "Cancel").PerformClick()
                 Else
-                    form.Controls.OfType(Of ComboBox)().First().Text = FileToChoose
+                    form.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = FileToChoose
                     FileToChoose = Nothing
                     buttons.First(Function(b) b.Text = "Open").PerformClick()
                 End If
