@@ -21,6 +21,11 @@ Partial Public Class Form1
     ''' </summary>
     Private Function Backup() As Boolean
 
+        ' The rules below compare paths written with Windows separators. Where the system's
+        ' separator is another (Mono on Linux), the paths are turned into that form first; on
+        ' Windows nothing changes.
+        Dim appPath As String = WinPath(Variables.appPath)
+
         ' Takes the text between the first two hyphens of the license label, lazily: "X-1234-AB-9"
         ' gives "1234". It names both the copy folder and the zip. Without two hyphens the group
         ' value is empty.
@@ -49,7 +54,7 @@ Partial Public Class Form1
         Dim xmlInclude As XmlAttribute = CType(xml.SelectSingleNode("/configuration/appSettings/add[@key = 'BackupDir']/@value"), XmlAttribute)
         ' A trailing separator is removed because the patterns below append "\0\*" and the like.
         ' "D:\Data\" becomes "D:\Data".
-        Dim Ordner As String = xmlInclude.Value.TrimEnd(System.IO.Path.DirectorySeparatorChar)
+        Dim Ordner As String = WinPath(xmlInclude.Value.TrimEnd(System.IO.Path.DirectorySeparatorChar))
         '******************************************************************************************************
 
         Try
@@ -196,7 +201,7 @@ Partial Public Class Form1
                 Backup_TextBox.Text = "Backup Copy Start"
                 ' GetFiles lists the whole tree before the loop starts. An unreadable subfolder
                 ' throws here, and then no file is copied.
-                For Each Path As String In System.IO.Directory.GetFiles(appPath, "*", System.IO.SearchOption.AllDirectories)
+                For Each Path As String In System.IO.Directory.GetFiles(appPath, "*", System.IO.SearchOption.AllDirectories).Select(AddressOf WinPath)
                     Dim In_Wl As Boolean = True
                     ' Every check below runs once per exclusion pattern, and In_Wl carries over
                     ' between rounds. A pattern match sets it to False and nothing later sets it
@@ -331,7 +336,7 @@ Partial Public Class Form1
                         ' folder "C:\App\Cfg\X" give "\Cfg\X", so the copy goes to
                         ' PfadBackupLic\Cfg\X. Replace compares case-sensitively and removes every
                         ' occurrence.
-                        Dim Untervz As String = Replace(System.IO.Path.GetDirectoryName(Path), appPath, "")
+                        Dim Untervz As String = Replace(WinPath(System.IO.Path.GetDirectoryName(Path)), appPath, "")
 
                         Dim Quelldat As String = Pfad
                         Dim Zieldat As String = PfadBackupLic & Untervz & "\" & Datei
@@ -369,7 +374,7 @@ Partial Public Class Form1
                             ' This pass applies only the exclusion list and the .bak age rule. The
                             ' note\customer override and the Standard whitelist do not apply here.
                             ' Files go under PfadBackupLic\BackDir.
-                            For Each Path As String In System.IO.Directory.GetFiles(Ordner, "*", System.IO.SearchOption.AllDirectories)
+                            For Each Path As String In System.IO.Directory.GetFiles(Ordner, "*", System.IO.SearchOption.AllDirectories).Select(AddressOf WinPath)
                                 Dim In_Wl As Boolean = True
                                 For Each stuff As String In AuslassVerzeichnisse
                                     If Path.ToLower Like stuff.ToLower Then
@@ -394,7 +399,7 @@ Partial Public Class Form1
                                 If In_Wl = True Then
                                     Dim Pfad As String = Path
                                     Dim Datei As String = IO.Path.GetFileName(Path)
-                                    Dim Untervz As String = Replace(System.IO.Path.GetDirectoryName(Path), Ordner, "")
+                                    Dim Untervz As String = Replace(WinPath(System.IO.Path.GetDirectoryName(Path)), Ordner, "")
 
                                     Dim Quelldat As String = Pfad
                                     Dim Zieldat As String = PfadBackupLic & "\BackDir" & Untervz & "\" & Datei
@@ -501,6 +506,13 @@ Partial Public Class Form1
             My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbCrLf & "[BackUp] " & vbCrLf & ex_BackupButton.Message & vbCrLf & "[/Backup]" & vbCrLf, True)
             Return False
         End Try
+    End Function
+
+    ''' <summary>
+    ''' The path with Windows separators, as the backup rules are written.
+    ''' </summary>
+    Private Shared Function WinPath(path As String) As String
+        Return path.Replace(System.IO.Path.DirectorySeparatorChar, Global.Microsoft.VisualBasic.ChrW(92))
     End Function
 
 #End Region
