@@ -14,4 +14,18 @@ Module Program
         Threading.Thread.Sleep(Threading.Timeout.Infinite)
         Return 0
     End Function
+
+    ''' <summary>Accepts connections on 127.0.0.1:port, each served on a thread of its own.</summary>
+    Public Sub Listen(port As Integer, serve As Action(Of Net.Sockets.TcpClient))
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, port)
+        listener.Start()
+        Dim worker As New Threading.Thread(Sub()
+                                               Do
+                                                   Dim client As Net.Sockets.TcpClient = listener.AcceptTcpClient()
+                                                   Dim session As New Threading.Thread(Sub() serve(client)) With {.IsBackground = True}
+                                                   session.Start()
+                                               Loop
+                                           End Sub) With {.IsBackground = True}
+        worker.Start()
+    End Sub
 End Module

@@ -44,16 +44,7 @@ Public Class TdsServer
     End Function
 
     Public Sub Start()
-        Dim listener As New TcpListener(IPAddress.Loopback, 1433)
-        listener.Start()
-        Dim worker As New Threading.Thread(Sub()
-                                               Do
-                                                   Dim client As TcpClient = listener.AcceptTcpClient()
-                                                   Dim session As New Threading.Thread(Sub() Serve(client)) With {.IsBackground = True}
-                                                   session.Start()
-                                               Loop
-                                           End Sub) With {.IsBackground = True}
-        worker.Start()
+        Program.Listen(1433, AddressOf Serve)
     End Sub
 
     Private Sub Serve(client As TcpClient)
