@@ -18,6 +18,17 @@ Module SupportTests
         Check(Dialogs.Said("Es fehlen: (Telefon)") AndAlso form.Tab_Main.SelectedIndex = 4, "missing contact data sends the user to CFG")
     End Sub
 
+    Public Sub SupportButtonOpensTheSupportTabOrTheWebPage()
+        Install()
+        Dim form As Form1 = StartForm()
+        form.cmdSupport.PerformClick()
+        Check(form.Tab_Main.SelectedTab Is form.Tab_Support, "TaskbarSupport opens the SUPPORT tab")
+        form.Tab_Main.SelectedTab = form.Tab_START
+        form.TaskbarSupport_CheckBox.Checked = False
+        form.cmdSupport.PerformClick()
+        Check(form.Tab_Main.SelectedTab Is form.Tab_START AndAlso ProgramLog(Variables.appPath).Contains("[SupportAnfrage]"), "otherwise the web page (no browser here: the program logs it)")
+    End Sub
+
     Public Sub IncompleteTicketIsRefusedWithTheReasons()
         Dim form As Form1 = EnterSupport()
         form.Button_SupportSend.PerformClick()
