@@ -184,8 +184,9 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
 
         Public Sub ClearContents()
+            Dim columnEnd As Integer = LastColumn
             For r = _top To LastRow
-                For c = _left To LastColumn
+                For c = _left To columnEnd
                     _sheet.Cell(r, c).Clear(XLClearOptions.Contents)
                 Next
             Next
@@ -193,8 +194,9 @@ Namespace Microsoft.Office.Interop.Excel
 
         ''' <summary>Copies the values to Destination, starting at its first cell.</summary>
         Public Sub Copy(Destination As Range)
+            Dim columnEnd As Integer = LastColumn
             For r = _top To LastRow
-                For c = _left To LastColumn
+                For c = _left To columnEnd
                     SetCell(Destination._sheet.Cell(Destination._top + r - _top, Destination._left + c - _left), CellValue(_sheet.Cell(r, c)))
                 Next
             Next
@@ -203,8 +205,9 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>The first cell, row by row, whose text is What ("" finds the first empty cell); Nothing when none is.</summary>
         Public Function Find(What As Object) As Range
             Dim text As String = If(What Is Nothing, "", What.ToString())
+            Dim columnEnd As Integer = LastColumn
             For r = _top To LastRow
-                For c = _left To LastColumn
+                For c = _left To columnEnd
                     Dim v As Object = CellValue(_sheet.Cell(r, c))
                     If If(v Is Nothing, "", v.ToString()) = text Then Return New Range(_sheet, r, c, r, c)
                 Next
