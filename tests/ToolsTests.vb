@@ -62,8 +62,7 @@ Module ToolsTests
         Dim log As String = ProgramLog(app)
         Check(log.Contains("Downloaded: Auftrag_1001.txt"), "new file fetched: " & log)
         Check(Not log.Contains("Downloaded: Auftrag_1002.txt") AndAlso Not log.Contains("Liste.pdf"), "known and non-.txt files skipped")
-        Check(Pump(Function() File.Exists(app & "/HostPrograms.log"), 15), "converter started")
-        Check(File.ReadAllText(app & "/HostPrograms.log").Contains("Pdf2SrFlex.exe"), "Pdf2SrFlex started")
+        Check(Pump(Function() File.Exists(app & "/HostPrograms.log") AndAlso File.ReadAllText(app & "/HostPrograms.log").Contains("Pdf2SrFlex.exe"), 15), "Pdf2SrFlex started")
         Check(Pump(Function() File.Exists(app & "/LANDANIX-CH-Taskbar/IFTP/Processed/Auftrag_1001.txt"), 15), "converter took the new file")
         Check(File.ReadAllText(app & "/LANDANIX-CH-Taskbar/IFTP/Processed/Auftrag_1002.txt") = "schon verarbeitet", "the known file stays as it was")
     End Sub

@@ -6,7 +6,22 @@ Public Module HostProgram
     Public Function Run(args As String()) As Integer
         Dim name As String = Path.GetFileName(args(0))
         Dim rest As String() = args.Skip(1).ToArray()
-        File.AppendAllText(Path.Combine(Path.GetDirectoryName(args(0)), "HostPrograms.log"), name & " " & String.Join(" ", rest) & vbLf)
+        Dim log As String = Path.Combine(Path.GetDirectoryName(args(0)), "HostPrograms.log")
+        ' Host programs started at the same moment would write over each other's line: a lock file
+        ' (created only when it does not exist) lets one write at a time.
+        For tries As Integer = 1 To 250
+            Try
+                File.Open(log & ".lock", FileMode.CreateNew).Dispose()
+                Exit For
+            Catch ex As IOException
+                Threading.Thread.Sleep(20)
+            End Try
+        Next
+        Try
+            File.AppendAllText(log, name & " " & String.Join(" ", rest) & vbLf)
+        Finally
+            File.Delete(log & ".lock")
+        End Try
         If name.StartsWith("Pdf2SrFlex") AndAlso rest.Length > 0 Then
             Dim folder As String = rest(0).Replace("\"c, "/"c)
             Directory.CreateDirectory(Path.Combine(folder, "Processed"))
