@@ -521,9 +521,10 @@ Partial Public Class Form1
                         si.CreateNoWindow = True
                         ' sc start needs administrator rights, hence cmd with the runas verb.
                         ' Runas requires UseShellExecute True, under which CreateNoWindow has no
-                        ' effect, so the Hidden window style is what keeps cmd out of sight.
+                        ' effect, so the Hidden window style is what keeps cmd out of sight. /C ends
+                        ' cmd when sc is done, so no hidden shell stays behind.
                         si.FileName = "CMD"
-                        si.Arguments = "/K sc start MSSQL$SRSQL"
+                        si.Arguments = "/C sc start MSSQL$SRSQL"
                         si.Verb = "runas"
                         p.StartInfo = si
                         p.Start()
@@ -582,7 +583,7 @@ Partial Public Class Form1
                         si.CreateNoWindow = True
                         ' This uses the same elevated cmd and sc pattern as CheckFixSrSQL.
                         si.FileName = "CMD"
-                        si.Arguments = "/K sc start SrServer"
+                        si.Arguments = "/C sc start SrServer"
                         si.Verb = "runas"
                         p.StartInfo = si
                         p.Start()

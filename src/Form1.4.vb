@@ -63,30 +63,31 @@ Partial Public Class Form1
                         If IFTP_DETAIL_LOG_CheckBox.Checked = True Then My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[DowsnloadIFTP] ReadLine: " & TXT & " [/DowsnloadIFTP]" & vbNewLine, True)
 
                         ' Only names ending in lowercase ".txt" that stay inside the IFTP folder
-                        ' are handled; ".TXT" or "..\a.txt" are skipped. A listed name shorter
-                        ' than four characters makes Substring throw, and the outer Catch then
-                        ' ends the whole run.
-                        If TXT.Substring(TXT.Length - 4) = ".txt" AndAlso IsInsideFolder(appPath & "\LANDANIX-CH-Taskbar\IFTP\", TXT) Then
-                            ' The pattern "*" & name matches any local file whose name ends with
-                            ' it, so remote "1.txt" counts as present when "21.txt" exists. The
-                            ' folders are checked in the order IFTP, Processed, Processed\Error,
-                            ' and the first hit stops the search.
-                            Dim aFile() As String = Directory.GetFiles(appPath & "\LANDANIX-CH-Taskbar\IFTP\", "*" & TXT)
+                        ' are handled; ".TXT" or "..\a.txt" are skipped, and so is a name shorter
+                        ' than that, such as "a".
+                        If TXT.EndsWith(".txt") AndAlso IsInsideFolder(appPath & "\LANDANIX-CH-Taskbar\IFTP\", TXT) Then
+                            ' The name itself is the pattern, so only a local file of that very
+                            ' name counts: remote "1.txt" is still fetched when "21.txt" exists.
+                            ' The folders are checked in the order IFTP, Processed,
+                            ' Processed\Error, and the first hit stops the search.
+                            Dim aFile() As String = Directory.GetFiles(appPath & "\LANDANIX-CH-Taskbar\IFTP\", TXT)
                             If aFile.Length > 0 Then
                                 If IFTP_DETAIL_LOG_CheckBox.Checked = True Then My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[DowsnloadIFTP] Exists: " & appPath & "\LANDANIX-CH-Taskbar\IFTP\" & TXT & " [/DowsnloadIFTP]" & vbNewLine, True)
                             Else
-                                aFile = Directory.GetFiles(appPath & "\LANDANIX-CH-Taskbar\IFTP\Processed\", "*" & TXT)
+                                aFile = Directory.GetFiles(appPath & "\LANDANIX-CH-Taskbar\IFTP\Processed\", TXT)
                                 If aFile.Length > 0 Then
                                     If IFTP_DETAIL_LOG_CheckBox.Checked = True Then My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[DowsnloadIFTP] Exists: " & appPath & "\LANDANIX-CH-Taskbar\IFTP\Processed\" & TXT & " [/DowsnloadIFTP]" & vbNewLine, True)
                                 Else
-                                    aFile = Directory.GetFiles(appPath & "\LANDANIX-CH-Taskbar\IFTP\Processed\Error\", "*" & TXT)
+                                    aFile = Directory.GetFiles(appPath & "\LANDANIX-CH-Taskbar\IFTP\Processed\Error\", TXT)
                                     If aFile.Length > 0 Then
                                         If IFTP_DETAIL_LOG_CheckBox.Checked = True Then My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[DowsnloadIFTP] Exists: " & appPath & "\LANDANIX-CH-Taskbar\IFTP\Processed\Error\" & TXT & " [/DowsnloadIFTP]" & vbNewLine, True)
                                     Else
                                         Try
                                             TextBox_PriretroFlex.Text = " Try2Download: " & TXT.ToString
                                             If IFTP_DETAIL_LOG_CheckBox.Checked = True Then My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[DowsnloadIFTP]  Try2Download: " & TXT & " [/DowsnloadIFTP]" & vbNewLine, True)
-                                            My.Computer.Network.DownloadFile(Pfad_IFTP_TextBox.Text.Replace("ftp.", "ftp://") & TXT, appPath & "\LANDANIX-CH-Taskbar\IFTP\" & TXT, User_IFTP_TextBox.Text, Pass_IFTP_TextBox.Text, False, 5000, True)
+                                            ' Only an address that starts with "ftp." gets the scheme; one that
+                                            ' has it already, such as "ftp://ftp.host/", stays as it is.
+                                            My.Computer.Network.DownloadFile(System.Text.RegularExpressions.Regex.Replace(Pfad_IFTP_TextBox.Text, "^ftp\.", "ftp://") & TXT, appPath & "\LANDANIX-CH-Taskbar\IFTP\" & TXT, User_IFTP_TextBox.Text, Pass_IFTP_TextBox.Text, False, 5000, True)
                                             My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[DowsnloadIFTP]  Downloaded: " & TXT & " [/DowsnloadIFTP]" & vbNewLine, True)
                                         Catch ex As Exception
                                             My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[TryDowsnloadIFTP]" & vbNewLine & ex.Message & vbNewLine & "[/TryDowsnloadIFTP]" & vbNewLine, True)
@@ -105,9 +106,11 @@ Partial Public Class Form1
             TextBox_PriretroFlex.Text = count.ToString & " New Files"
             My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[DowsnloadIFTP] " & count.ToString & " New Files [/DowsnloadIFTP]" & vbNewLine, True)
 
-            Dim txtPathEx = (Pdf2SrFlex_TextBox.Text & " " & appPath & "\LANDANIX-CH-Taskbar\IFTP\")
+            Dim txtPathEx = ("""" & Pdf2SrFlex_TextBox.Text & """ """ & appPath & "\LANDANIX-CH-Taskbar\IFTP\\""")
             ' Wait is False, so this returns at once and the TRUE logged below does not mean
-            ' conversion finished. The folder is passed after a single space.
+            ' conversion finished. The converter and the folder are quoted, so a space in either
+            ' does not split them; the folder's closing backslash is doubled so that it does not
+            ' escape the quote, and the converter gets "...\IFTP\".
             Shell(txtPathEx, AppWinStyle.MinimizedFocus, False)
 
             TextBox_PriretroFlex.Text = " Files berteit für FLEX"
@@ -146,15 +149,17 @@ Partial Public Class Form1
     ''' <summary>
     ''' Makes sure the workbook exists, downloading it if absent. Fills sheet SQL_DATA with the
     ''' Buchung rows for the model ID and then the Artikel names, and saves and opens the workbook
-    ''' only if both passes succeed. Logged failures still return True.
+    ''' only if both passes succeed. Logged failures still return True. Excel is quit on every
+    ''' path, also when the workbook is missing, does not open or cannot be saved.
     ''' </summary>
     Private Function Zeiterfassung() As Boolean
+        Dim objApp As Excel.Application = Nothing
         Try
             Dim sqlConB As String = "SELECT Artikel_ID, ZeitRaus ,ZeitRein FROM Buchung where Modell_ID = @Modell_ID"
             Dim sqlConC As String = "SELECT  Bezeichnung From Artikel WHERE Artikel_ID ="
             Dim objWorkBook As Excel.Workbook
             Dim objWorkSheet As Excel.Worksheet
-            Dim objApp As Excel.Application = New Excel.Application
+            objApp = New Excel.Application
             Dim filePath As String = System.IO.Path.GetFullPath(appPath & "\LANDANIX-CH-Taskbar\")
             Dim fileName As String = "Zeiterfassung_Mitarbeiter.xlsx"
             Dim excelList As New List(Of String)
@@ -167,8 +172,9 @@ Partial Public Class Form1
             Dim XLS_SqlE As Boolean = True
             Dim sServer As String = "Server=" & SQLinstance_TextBox.Text & ";Database=sr.db;"
             Dim SQLServerLoginPW As String
-            If SQL_Version2014_CheckBox.Checked = False Then SQLServerLoginPW = "User Id=sa;Password=<sa-password>;"
-            If SQL_Version2014_CheckBox.Checked = True Then SQLServerLoginPW = "User Id=sa;Password=<sa-password-2014>;"
+            ' The sa password is a setting of the program's config file (App.config).
+            If SQL_Version2014_CheckBox.Checked = False Then SQLServerLoginPW = "User Id=sa;Password=" & System.Configuration.ConfigurationManager.AppSettings("SqlPassword") & ";"
+            If SQL_Version2014_CheckBox.Checked = True Then SQLServerLoginPW = "User Id=sa;Password=" & System.Configuration.ConfigurationManager.AppSettings("SqlPassword2014") & ";"
 
             ' LOAD XLS
             Try
@@ -178,9 +184,10 @@ Partial Public Class Form1
                         TextBox_Zeiterfassung.Text = "Download XLS"
                         TextBox_Zeiterfassung.Refresh()
                         My.Computer.Network.DownloadFile(ServerURL & "/XLS/Zeiterfassung_Mitarbeiter.xlsx", appPath & "\LANDANIX-CH-Taskbar\Zeiterfassung_Mitarbeiter.xlsx", Nothing, Nothing, False, 10000, True)
+                        ' Set once the file is here, so a failed report below does not hide it.
+                        Dl_XLS = True
                         Dim LogTxt As String = web.DownloadString(ServerURL & "LOG/Log_XLS.php?info=" & Label_MSG_Version.Text & "||" & Label_GetLic.Text & "||" & Label_GetPcName.Text & "||" & "Zeiterfassung_Mitarbeiter.xlsx")
                         My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[Download_Zeiterfassung_Mitarbeiter.xlsx] TRUE [/Zeiterfassung_Mitarbeiter.xlsx]" & vbNewLine, True)
-                        Dl_XLS = True
                     Catch ex2 As Exception
                         My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[Download_Zeiterfassung_Mitarbeiter.xlsx]" & vbNewLine & ex2.Message & vbNewLine & "[/Download_Zeiterfassung_Mitarbeiter.xlsx]" & vbNewLine, True)
                     End Try
@@ -274,9 +281,8 @@ Partial Public Class Form1
                             Dim I_Artikel As Integer
                             I_Artikel = 2
                             ' Each ID gets its own query and the row counter advances once per
-                            ' returned name. Alignment with the first pass holds only while every
-                            ' ID returns exactly one row; zero or several rows shift every later
-                            ' name.
+                            ' ID, so the names stay on the rows of the first pass: an ID without
+                            ' a name leaves its row empty, and of several names the last stays.
                             For Each Artikel_ID As String In excelList
                                 Dim ConnectionStringQ = sServer & SQLServerLoginPW
                                 Using connectionr As New SqlConnection(ConnectionStringQ)
@@ -297,10 +303,10 @@ Partial Public Class Form1
                                             XLS_SqlE = False
                                             My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[XLS -MitarbeiterName]" & vbNewLine & ex3.Message & vbNewLine & "[/XLS -MitarbeiterName]" & vbNewLine, True)
                                         End Try
-                                        I_Artikel = I_Artikel + 1
                                     End While
                                     readerX.Close()
                                 End Using
+                                I_Artikel = I_Artikel + 1
                             Next
                         Catch ex2 As Exception
                             XLS_Sql = False
@@ -355,6 +361,8 @@ Partial Public Class Form1
             Return True
         Catch ex As Exception
             Return False
+        Finally
+            If objApp IsNot Nothing Then objApp.Quit()
         End Try
     End Function
 #End Region

@@ -7,7 +7,12 @@ Imports Microsoft.Office.Interop
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>
+    ''' Excel is quit on every path, also when the template is missing, the workbook does not open
+    ''' or cannot be saved.
+    ''' </summary>
     Private Function ProcessEinteilung() As Boolean
+        Dim xlApp As Excel.Application = Nothing
         Try
 
             Dim Query_Process As String = "SELECT Kunde_ID, Bezeichnung, Lieferdatum, Vorgang_ID, V_Vorgang_ID,VorgangStatus,LicNummer  FROM Vorgang "
@@ -15,7 +20,7 @@ Partial Public Class Form1
             Dim Query_Prozess_ModellID As String = "SELECT  Modell_ID From Buchung WHERE Vorgang_ID ="
             Dim Query_Modell_ProcessAW As String = "SELECT Verkaufspreis From Modell WHERE Modell_ID="
             Dim Query_Kunde_Name As String = "SELECT Name, Vorname, V_Kunde_ID From Kunde WHERE Kunde_ID="
-            Dim xlApp As New Excel.Application()
+            xlApp = New Excel.Application()
             Dim xlWorkBook As Excel.Workbook
             Dim xlWorkSheet As Excel.Worksheet
             Dim range As Excel.Range
@@ -52,11 +57,12 @@ Partial Public Class Form1
             Dim Target_Connection As String = "Server=" & SQLinstance_TextBox.Text & ";Database=sr.db;"
 
             ' The checkbox chooses the credentials, which are appended to Target_Connection
-            ' for every connection below.
+            ' for every connection below. The sa password is a setting of the program's config
+            ' file (App.config).
             If SQL_Version2014_CheckBox.Checked = False Then
-                SQL_Connection = "User Id=sa;Password=SQL_PASSWORD_PLACEHOLDER;"
+                SQL_Connection = "User Id=sa;Password=" & System.Configuration.ConfigurationManager.AppSettings("SqlPassword") & ";"
             Else
-                SQL_Connection = "User Id=sa;Password=SQL2014_PASSWORD_PLACEHOLDER;"
+                SQL_Connection = "User Id=sa;Password=" & System.Configuration.ConfigurationManager.AppSettings("SqlPassword2014") & ";"
             End If
 
             'Copy File
@@ -69,12 +75,11 @@ Partial Public Class Form1
                         ' The download shows no UI, waits up to 10 seconds to connect, and
                         ' overwrites any existing file.
                         My.Computer.Network.DownloadFile(Variables.ServerURL & "/XLS/" & XLS_File, Variables.appPath & "\LANDANIX-CH-Taskbar\" & XLS_File, Nothing, Nothing, False, 10000, True)
-                        ' This request runs before DownloadXLS_Success is set. If it throws,
-                        ' the downloaded template is not opened in this run and the user gets
-                        ' the not-found message.
+                        ' Set before the report below, so the downloaded template is opened even
+                        ' when the report fails.
+                        DownloadXLS_Success = True
                         Dim Log_Write As String = Variables.web.DownloadString(Variables.ServerURL & "LOG/Log_XLS.php?info=" & Label_MSG_Version.Text & "||" & Label_GetLic.Text & "||" & Label_GetPcName.Text & "||" & XLS_File)
                         My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[Download_" & XLS_File & "] TRUE [/Download_" & XLS_File & "]" & vbNewLine, True)
-                        DownloadXLS_Success = True
                     Catch ex As Exception
                         My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[Download_" & XLS_File & "]" & vbNewLine & ex.Message & vbNewLine & "[/Download_" & XLS_File & "]" & vbNewLine, True)
                     End Try
@@ -247,12 +252,13 @@ Partial Public Class Form1
 
                                     Try
                                         ' The order's V_Vorgang_ID is looked up in Index
-                                        ' column A, and its earlier Mitarbeiter, Datum and
-                                        ' Zeit are carried back into columns 7 to 9. For an
+                                        ' column A, as the whole cell, so "V-1001" does not
+                                        ' find "V-10010", and its earlier Mitarbeiter, Datum
+                                        ' and Zeit are carried back into columns 7 to 9. For an
                                         ' order not yet in Index, Find returns Nothing and the
                                         ' .Row access throws. The empty catch then leaves
                                         ' columns 7 to 9 blank.
-                                        Row_Once = xlWorkBook.Sheets("Index").Range("A1:A" & Row_Deleted.ToString).Find(reader.GetValue(4).ToString).Row
+                                        Row_Once = xlWorkBook.Sheets("Index").Range("A1:A" & Row_Deleted.ToString).Find(reader.GetValue(4).ToString, LookAt:=Excel.XlLookAt.xlWhole).Row
                                         xlsAllProcess(Count_Process, 7) = xlWorkBook.Sheets("Index").Cells(Row_Once, 2)
                                         xlsAllProcess(Count_Process, 8) = xlWorkBook.Sheets("Index").Cells(Row_Once, 3)
                                         xlsAllProcess(Count_Process, 9) = xlWorkBook.Sheets("Index").Cells(Row_Once, 4)
@@ -281,9 +287,9 @@ Partial Public Class Form1
                     TextBox_ProcessEinteilung.Text = "SQL -query_Kunde_Name"
                     TextBox_ProcessEinteilung.Refresh()
                     ' KundeArray was filled in the same order as rows 1 onward of
-                    ' xlsAllProcess. Count_Process advances per row read, not per ID. Names
-                    ' land on the right orders only while each Kunde_ID returns exactly one
-                    ' row.
+                    ' xlsAllProcess. Count_Process advances once per ID, so each name lands on
+                    ' its own order: a Kunde_ID without a row leaves its order's customer
+                    ' empty, and of several rows the last stays.
                     For Each KundeID In KundeArray
                         Using cnKunde As New SqlConnection(Target_Connection & SQL_Connection)
                             Dim cmdKunde As New SqlCommand(Query_Kunde_Name & "@Kunde_ID", cnKunde)
@@ -293,9 +299,9 @@ Partial Public Class Form1
                             While reader.Read()
                                 xlsAllProcess(Count_Process, 1) = reader.GetValue(0).ToString & " " & reader.GetValue(1).ToString
                                 xlsAllProcess(Count_Process, 0) = reader.GetValue(2).ToString
-                                Count_Process += 1
                             End While
                         End Using
+                        Count_Process += 1
                     Next
                 Catch ex As Exception
                     IndexXLS_Success = False
@@ -358,7 +364,7 @@ Partial Public Class Form1
                                 xlWorkSheet = xlWorkBook.Sheets("SrProcess")
                                 ' The whole array is assigned in one call rather than cell by
                                 ' cell.
-                                xlWorkSheet.Range("A1:J502").Value = xlsAllProcess
+                                xlWorkSheet.Range("A1:J501").Value = xlsAllProcess
                                 xlWorkSheet = xlWorkBook.Sheets("Mitarbeiter")
                                 xlWorkSheet.Range("A1:A201").Value = xlsAllMitarbeiter
                                 xlWorkSheet = xlWorkBook.Sheets("Datum")
@@ -410,6 +416,8 @@ Partial Public Class Form1
             TextBox_ProcessEinteilung.Refresh()
             My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[ProcessEinteilung]" & vbNewLine & ex.Message & vbNewLine & "[/ProcessEinteilung]" & vbNewLine, True)
             Return False
+        Finally
+            If xlApp IsNot Nothing Then xlApp.Quit()
         End Try
     End Function
 

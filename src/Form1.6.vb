@@ -30,6 +30,20 @@ Partial Public Class Form1
         End If
     End Sub
 
+    ''' <summary>
+    ''' BackupSQL and Backup run on the BackgroundWorker threads, while the form's controls belong
+    ''' to the UI thread: they read a control through FromUi and change one through OnUi, which run
+    ''' that access on the UI thread.
+    ''' </summary>
+    Private Function FromUi(Of T)(read As Func(Of T)) As T
+        If InvokeRequired Then Return CType(Invoke(read), T)
+        Return read()
+    End Function
+
+    Private Sub OnUi(change As Action)
+        If InvokeRequired Then Invoke(change) Else change()
+    End Sub
+
     Private Function BackupSQL() As Boolean
         My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[BackUpSqlStart] " & "True" & " [/BackUpSqlStart]" & vbNewLine, True)
         Try
@@ -38,22 +52,24 @@ Partial Public Class Form1
             ' The licence folder name is the text between the first two hyphens of the licence
             ' label, e.g. "AB-1234-X" gives "1234". Without a match it is empty and the backups
             ' land directly in the BackupDBs folder.
-            Dim LicRead As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(Label_GetLic.Text, "-(.*?)-")
+            Dim LicRead As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(FromUi(Function() Label_GetLic.Text), "-(.*?)-")
             Dim LicDIR As String = LicRead.Groups(1).Value
             ' The default is written back into the text box, so later runs and the form show the
             ' path actually used.
-            If PfadBackup_TextBox.Text = "" Then
-                PfadBackup_TextBox.Text = Variables.appPath & "\LANDANIX-CH-Taskbar\Backup"
+            If FromUi(Function() PfadBackup_TextBox.Text) = "" Then
+                OnUi(Sub() PfadBackup_TextBox.Text = Variables.appPath & "\LANDANIX-CH-Taskbar\Backup")
             End If
-            Dim Backup_DIR As String = PfadBackup_TextBox.Text & "\" & LicDIR & "\BackupDBs\"
+            Dim Backup_DIR As String = FromUi(Function() PfadBackup_TextBox.Text) & "\" & LicDIR & "\BackupDBs\"
             ' dbid 1 to 4 are the SQL Server system databases, so only user databases are listed.
             Dim SR_FilialenQuery As String = "SELECT name FROM master.dbo.sysdatabases where dbid > 4"
-            Dim SQLserver As String = "Server=" & Me.SQLinstance_TextBox.Text & ";Database=" & "sr.db" & ";"
+            Dim SQLserver As String = "Server=" & FromUi(Function() Me.SQLinstance_TextBox.Text) & ";Database=" & "sr.db" & ";"
             Dim SQLUserPass As String
-            If SQL_Version2014_CheckBox.Checked = False Then
-                SQLUserPass = "User Id=sa;Password=<sql-password>;"
+            ' The sa password is a setting of the program's config file (App.config), not part of
+            ' the code.
+            If FromUi(Function() SQL_Version2014_CheckBox.Checked) = False Then
+                SQLUserPass = "User Id=sa;Password=" & System.Configuration.ConfigurationManager.AppSettings("SqlPassword") & ";"
             Else
-                SQLUserPass = "User Id=sa;Password=<sql2014-password>;"
+                SQLUserPass = "User Id=sa;Password=" & System.Configuration.ConfigurationManager.AppSettings("SqlPassword2014") & ";"
             End If
 
             Using SQL_connection As New SqlConnection(SQLserver & SQLUserPass)
@@ -66,7 +82,7 @@ Partial Public Class Form1
                     Try
                         ' Standard mode backs up only these three databases, compared
                         ' case-insensitively.
-                        If Me.BackupStandard_CheckBox.Checked Then
+                        If FromUi(Function() Me.BackupStandard_CheckBox.Checked) Then
                             If MkReader.GetValue(0).ToString.ToUpper = "SR.DB" Then
                                 lines.Add(MkReader.GetValue(0))
                             ElseIf MkReader.GetValue(0).ToString.ToUpper = "MK.DX" Then
@@ -103,7 +119,7 @@ Partial Public Class Form1
                 ' statement. SQL Server resolves the path on its own machine, so Backup_DIR must
                 ' be reachable from the server as well as from here.
                 Dim BAKCommand As String = "BACKUP DATABASE [" & SR_DB.Replace("]", "]]") & "] TO DISK='" & (Backup_DIR & SR_DB & ".BAKCH").Replace("'", "''") & "'"
-                Backup_TextBox.Text = Backup_DIR & SR_DB & ".BAKCH'"
+                OnUi(Sub() Backup_TextBox.Text = Backup_DIR & SR_DB & ".BAKCH")
                 Try
                     Using SQL_connection As New SqlConnection(SQLserver & SQLUserPass)
                         Dim SQLCOM As SqlCommand = New SqlCommand(BAKCommand, SQL_connection)
@@ -121,13 +137,13 @@ Partial Public Class Form1
 
                 End Try
             Next
-            Backup_TextBox.Text = "SQL Backup Finish"
+            OnUi(Sub() Backup_TextBox.Text = "SQL Backup Finish")
             My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & "[BackUpSqlStop] " & "True" & " [/BackUpSqlStop]" & vbNewLine, True)
             ' Set only when the whole loop has run without an outer exception.
             Backup_SQL = 1
             Return True
         Catch ex As Exception
-            Backup_TextBox.Text = "Error Backup SQL - See Log"
+            OnUi(Sub() Backup_TextBox.Text = "Error Backup SQL - See Log")
             My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", Format(Date.Now, "yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[BackUpSql] " & vbNewLine & ex.Message & vbNewLine & "[/BackupSql]" & vbNewLine, True)
             Return False
         End Try
@@ -151,7 +167,6 @@ Partial Public Class Form1
             ' The ZIP step starts only after the SQL worker finishes, and only if neither worker
             ' is busy and the space check passes.
             If CheckDiskSpace4Backup() Then
-                Control.CheckForIllegalCrossThreadCalls = False
                 Me.BackgroundWorker_BackupZIP.RunWorkerAsync()
             End If
         End If

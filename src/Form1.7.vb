@@ -29,19 +29,18 @@ Partial Public Class Form1
         ' Takes the text between the first two hyphens of the license label, lazily: "X-1234-AB-9"
         ' gives "1234". It names both the copy folder and the zip. Without two hyphens the group
         ' value is empty.
-        Dim match As Match = Regex.Match(Label_GetLic.Text, "-(.*?)-")
+        Dim match As Match = Regex.Match(FromUi(Function() Label_GetLic.Text), "-(.*?)-")
         Dim Lic As String = match.Groups(1).Value
 
-        If PfadBackup_TextBox.Text = "" Then
-            PfadBackup_TextBox.Text = appPath & "\LANDANIX-CH-Taskbar\Backup"
+        If FromUi(Function() PfadBackup_TextBox.Text) = "" Then
+            OnUi(Sub() PfadBackup_TextBox.Text = appPath & "\LANDANIX-CH-Taskbar\Backup")
         End If
-        Dim PfadBackupLic As String = PfadBackup_TextBox.Text & "\" & Lic
+        Dim PfadBackupLic As String = FromUi(Function() PfadBackup_TextBox.Text) & "\" & Lic
         Dim PfadBackupLicZip As String = PfadBackupLic & ".zip"
 
         Dim numb As Integer = 0
-        ' Starts at -1, so the reported count is the number of zip entries minus one: 120 entries
-        ' give 119.
-        Dim numdZip As Integer = -1
+        ' Counts the zip's entries, one per file (and per empty folder).
+        Dim numdZip As Integer = 0
 
         'Lese Include Verarbeitung aus SrServer.exe.Config
         '******************************************************************************************************
@@ -63,13 +62,17 @@ Partial Public Class Form1
             ' the backup.
             My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[BAKPath] " & PfadBackupLic & " [/BAKPath]" & vbCrLf, True)
 
+            ' The boxes are read once, on the UI thread, for the whole run: the filter below uses
+            ' BackupStandard and BackupDebug for every file.
+            Dim BackupStandard As Boolean = FromUi(Function() BackupStandard_CheckBox.Checked)
+            Dim BackupDebug As Boolean = FromUi(Function() BackupDebug_CheckBox.Checked)
             Dim Backup_Mode As String = "NONE"
             ' Standard is assigned last, so it wins when both boxes are checked. Backup_Mode only
-            ' goes into the log; the filter reads BackupStandard_CheckBox itself.
-            If BackupAll_CheckBox.Checked = True Then
+            ' goes into the log; the filter reads BackupStandard itself.
+            If FromUi(Function() BackupAll_CheckBox.Checked) = True Then
                 Backup_Mode = "ALL"
             End If
-            If BackupStandard_CheckBox.Checked = True Then
+            If BackupStandard = True Then
                 Backup_Mode = "STANDARD"
             End If
             My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[BackUpStart] " & Backup_Mode & " [/BackUpStart]" & vbCrLf, True)
@@ -198,7 +201,7 @@ Partial Public Class Form1
 
             Try
                 My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[BackUpCopyStart] True [/BackUpCopyStart]" & vbCrLf, True)
-                Backup_TextBox.Text = "Backup Copy Start"
+                OnUi(Sub() Backup_TextBox.Text = "Backup Copy Start")
                 ' GetFiles lists the whole tree before the loop starts. An unreadable subfolder
                 ' throws here, and then no file is copied.
                 For Each Path As String In System.IO.Directory.GetFiles(appPath, "*", System.IO.SearchOption.AllDirectories).Select(AddressOf WinPath)
@@ -241,7 +244,7 @@ Partial Public Class Form1
                             Dim Standard_SuchModus As Boolean = False
                             ' Standard mode is a whitelist on top of the exclusions: a file stays
                             ' only if one of the rules below matches it.
-                            If BackupStandard_CheckBox.Checked = True Then
+                            If BackupStandard = True Then
                                 'wird nur kopiert Wenn:
                                 'mit pfadat Ordner 
                                 '.bak*
@@ -334,9 +337,10 @@ Partial Public Class Form1
                         Dim Datei As String = IO.Path.GetFileName(Path)
                         ' Strips appPath to get the folder relative to it. appPath "C:\App" and
                         ' folder "C:\App\Cfg\X" give "\Cfg\X", so the copy goes to
-                        ' PfadBackupLic\Cfg\X. Replace compares case-sensitively and removes every
-                        ' occurrence.
-                        Dim Untervz As String = Replace(WinPath(System.IO.Path.GetDirectoryName(Path)), appPath, "")
+                        ' PfadBackupLic\Cfg\X. Replace compares case-sensitively and removes only
+                        ' the first occurrence, the leading appPath: with appPath "\LANDANIX" the
+                        ' folder "\LANDANIX\LANDANIX-CH-Taskbar" gives "\LANDANIX-CH-Taskbar".
+                        Dim Untervz As String = Replace(WinPath(System.IO.Path.GetDirectoryName(Path)), appPath, "", 1, 1)
 
                         Dim Quelldat As String = Pfad
                         Dim Zieldat As String = PfadBackupLic & Untervz & "\" & Datei
@@ -344,7 +348,7 @@ Partial Public Class Form1
                             System.IO.Directory.CreateDirectory(PfadBackupLic & Untervz)
                         End If
 
-                        Backup_TextBox.Text = "Copy: " & Quelldat
+                        OnUi(Sub() Backup_TextBox.Text = "Copy: " & Quelldat)
                         ' FileCopy overwrites an existing target. An exception from a single file,
                         ' such as a locked one, ends the copy stage, including the BackupDir pass.
                         ' The outer catch logs it, and the zip is still built from what was copied
@@ -352,12 +356,12 @@ Partial Public Class Form1
                         FileSystem.FileCopy(Quelldat, Zieldat)
                         numb = numb + 1
 
-                        If BackupDebug_CheckBox.Checked = True Then
+                        If BackupDebug = True Then
                             My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[BackUpDebug](Mode = Standard /Save= TRUE) " & Path.ToLower & " [/BackUpDebug]" & vbCrLf, True)
                         End If
 
                     Else
-                        If BackupDebug_CheckBox.Checked = True Then
+                        If BackupDebug = True Then
                             My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[BackUpDebug](Mode = Standard /Save= FALSE) " & Path.ToLower & " [/BackUpDebug]" & vbCrLf, True)
                         End If
                     End If
@@ -399,14 +403,14 @@ Partial Public Class Form1
                                 If In_Wl = True Then
                                     Dim Pfad As String = Path
                                     Dim Datei As String = IO.Path.GetFileName(Path)
-                                    Dim Untervz As String = Replace(WinPath(System.IO.Path.GetDirectoryName(Path)), Ordner, "")
+                                    Dim Untervz As String = Replace(WinPath(System.IO.Path.GetDirectoryName(Path)), Ordner, "", 1, 1)
 
                                     Dim Quelldat As String = Pfad
                                     Dim Zieldat As String = PfadBackupLic & "\BackDir" & Untervz & "\" & Datei
                                     If Not System.IO.Directory.Exists(PfadBackupLic & "\BackDir" & Untervz) Then
                                         System.IO.Directory.CreateDirectory(PfadBackupLic & "\BackDir" & Untervz)
                                     End If
-                                    Backup_TextBox.Text = "Copy: " & Quelldat
+                                    OnUi(Sub() Backup_TextBox.Text = "Copy: " & Quelldat)
                                     FileSystem.FileCopy(Quelldat, Zieldat)
                                     numb = numb + 1
                                 End If
@@ -424,7 +428,7 @@ Partial Public Class Form1
                 End Try
 
                 My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[BackUpCopyStop] True [/BackUpCopyStop]" & vbCrLf, True)
-                Backup_TextBox.Text = "Backup Copy Finish"
+                OnUi(Sub() Backup_TextBox.Text = "Backup Copy Finish")
                 Backup_Copy = True
             Catch ex_Backup_ZIP As Exception
                 My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbCrLf & "[BackUpCopy] " & vbCrLf & ex_Backup_ZIP.Message & vbCrLf & "[/BackupCopy]" & vbCrLf, True)
@@ -436,7 +440,7 @@ Partial Public Class Form1
             Try
                 My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[BackUpZipStart] True [/BackUpZipStart]" & vbCrLf, True)
                 ' The zip is a sibling of the copy folder, so it is not part of its own source.
-                Backup_TextBox.Text = "Backup Zip Start - this will take awhile"
+                OnUi(Sub() Backup_TextBox.Text = "Backup Zip Start - this will take awhile")
 
                 'Create ZIP
                 ZipFile.CreateFromDirectory(PfadBackupLic, PfadBackupLicZip)
@@ -448,11 +452,11 @@ Partial Public Class Form1
                 End Using
                 Backup_ZipFiles = numdZip.ToString
                 My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[BackUpZipStop] True [/BackUpZipStop]" & vbCrLf, True)
-                Backup_TextBox.Text = "Backup Zip Finish"
+                OnUi(Sub() Backup_TextBox.Text = "Backup Zip Finish")
                 Backup_ZIP = True
 
             Catch ex As Exception
-                Backup_TextBox.Text = "Error Backup ZIP- See Log"
+                OnUi(Sub() Backup_TextBox.Text = "Error Backup ZIP- See Log")
                 My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbCrLf & "[BackUpZip] " & vbCrLf & ex.Message & vbCrLf & "[/BackupZip]" & vbCrLf, True)
             End Try
             ' The size and free-space report runs only if a zip file exists at this point.
@@ -496,13 +500,13 @@ Partial Public Class Form1
                 info_bac = Replace(ThisDrive & " " & info_bac, "\", "")
                 My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[BackUpInfo] " & info_zip.ToString & " Size / " & numb.ToString & " Files / " & numdZip.ToString & " Entrys / " & info_bac.ToString & " Free [/BackUpInfo]" & vbCrLf, True)
                 My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[BackUpStop] True [/BackUpStop]" & vbCrLf, True)
-                Backup_TextBox.Text = "Backup2Zip Finish: " & info_zip.ToString & " Size / " & numb.ToString & " Files / " & numdZip.ToString & " Entrys / " & info_bac & " Free"
+                OnUi(Sub() Backup_TextBox.Text = "Backup2Zip Finish: " & info_zip.ToString & " Size / " & numb.ToString & " Files / " & numdZip.ToString & " Entrys / " & info_bac & " Free")
             End If
 
             Return True
 
         Catch ex_BackupButton As Exception
-            Backup_TextBox.Text = "Error Backup- See Log"
+            OnUi(Sub() Backup_TextBox.Text = "Error Backup- See Log")
             My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbCrLf & "[BackUp] " & vbCrLf & ex_BackupButton.Message & vbCrLf & "[/Backup]" & vbCrLf, True)
             Return False
         End Try

@@ -110,9 +110,6 @@ Partial Public Class Form1
                 If CheckDiskSpace4Backup() = True Then
                     ' Set before the worker starts, so the duration covers the whole run.
                     Backup_Start = Now
-                    ' This is a static setting that switches off the cross-thread check for all
-                    ' controls in the application, not only for this run.
-                    Control.CheckForIllegalCrossThreadCalls = False
                     BackgroundWorker_BackupSQL.RunWorkerAsync()
                 End If
             End If
@@ -147,7 +144,6 @@ Partial Public Class Form1
                 Else
                     If CheckDiskSpace4Backup() = True Then
                         Backup_Start = Now
-                        Control.CheckForIllegalCrossThreadCalls = False
                         BackgroundWorker_BackupSQL.RunWorkerAsync()
                     End If
                 End If
@@ -241,11 +237,12 @@ Partial Public Class Form1
  ".JSE", ".LIB", ".LNK", ".MDE", ".MSC", ".MSI", ".MSP", ".MST", ".NSH", ".PIF", ".SCR", ".SCT", ".SHB", ".SYS", ".VB" _
 , ".VBE", ".VBS", ".VXD", ".WSC", ".WSF", ".WSH", ".CAB"}
 
-            ' The comparison is case-insensitive because both sides are upper-cased.
-            Dim reservedExtension As String = System.Array.Find(Of String)(definedExtensions, Function(x) x.ToUpper = System.IO.Path.GetExtension(OpenFileDialog1.FileName).ToUpper)
+            ' Every chosen file is checked. The comparison is case-insensitive because both sides
+            ' are upper-cased.
+            Dim reservedExtension As String = System.Array.Find(Of String)(definedExtensions, Function(x) OpenFileDialog1.FileNames.Any(Function(f) x.ToUpper = System.IO.Path.GetExtension(f).ToUpper))
             If reservedExtension IsNot Nothing = True Then
-                If CheckBox_Franzoesisch.Checked Then MsgBox("Il ne peut pas envoyer aucun Fichiers y avoir aucun " & System.IO.Path.GetExtension(OpenFileDialog1.FileName).ToUpper & " Fichiers à envoyer")
-                If CheckBox_Deutsch.Checked Then MsgBox("Es können keine " & System.IO.Path.GetExtension(OpenFileDialog1.FileName).ToUpper & " Dateien Vesendet werden")
+                If CheckBox_Franzoesisch.Checked Then MsgBox("Il ne peut pas envoyer aucun Fichiers y avoir aucun " & reservedExtension & " Fichiers à envoyer")
+                If CheckBox_Deutsch.Checked Then MsgBox("Es können keine " & reservedExtension & " Dateien Vesendet werden")
                 ' When blocked, none of the selected files are added.
                 Exit Sub
             End If

@@ -114,6 +114,9 @@ Partial Public Class Form1
                 Timer_SupportSend.Interval = 3000
                 Timer_SupportSend.Start()
 
+                ' An incomplete ticket is neither sent nor reported to the server.
+                Exit Sub
+
             Else 'Alles okai
 
                 Dim strTicketName As String = ""
@@ -194,8 +197,12 @@ Partial Public Class Form1
                 Catch ex As Exception
 
                     MsgBox(ex.Message)
-                    ' On failure the mail body stays "", and saving and sending still go ahead.
+                    ' On failure nothing is saved, sent or reset, so the request does not go out as
+                    ' an empty mail and the form keeps what it holds.
                     My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\" & "LANDANIX-CH-Taskbar" & "-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[TicketTyp] " & vbNewLine & ex.Message & vbNewLine & "[/TicketTyp]" & vbNewLine, True)
+                    Timer_SupportSend.Interval = 3000
+                    Timer_SupportSend.Start()
+                    Exit Sub
 
                 End Try
 
@@ -264,21 +271,21 @@ Partial Public Class Form1
                     strMailFrom = "helpdesk@support.example"
                 End If
 
-                If CheckBox_MailOwn.Checked = True Then
-                    strMailHost = TextBox_MailHost.Text
-                    ' Implicit conversions. The port text must be numeric and the SSL combo text
-                    ' must read True or False. These lines sit outside the Try.
-                    intMailPort = TextBox_MailPort.Text
-                    blnMailSSL = ComboBox_MailSSL.Text
-
-                    strMailUser = TextBox_MailUser.Text
-                    strMailPASS = TextBox_MailPASS.Text
-
-                    strMailFrom = TextBox_MailFrom.Text
-
-                End If
-
                 Try
+                    If CheckBox_MailOwn.Checked = True Then
+                        strMailHost = TextBox_MailHost.Text
+                        ' Implicit conversions. The port text must be numeric and the SSL combo
+                        ' text must read True or False; otherwise the Catch below logs it and the
+                        ' ticket counts as not sent.
+                        intMailPort = TextBox_MailPort.Text
+                        blnMailSSL = ComboBox_MailSSL.Text
+
+                        strMailUser = TextBox_MailUser.Text
+                        strMailPASS = TextBox_MailPASS.Text
+
+                        strMailFrom = TextBox_MailFrom.Text
+
+                    End If
 
                     Dim newMail As New MimeMessage
 
@@ -325,11 +332,15 @@ Partial Public Class Form1
 
                     newMail.Body = bodybuilder.ToMessageBody
 
-                    Dim client As New SmtpClient
-                    client.Connect(strMailHost, intMailPort, SecureSocketOptions.StartTls)
-                    client.Authenticate(strMailUser, strMailPASS)
-                    client.Send(newMail)
-                    client.Disconnect(True)
+                    ' SSL True asks for STARTTLS, or for TLS from the start on port 465 (implicit
+                    ' SSL); False sends without encryption. Using closes the connection also when
+                    ' a step throws.
+                    Using client As New SmtpClient
+                        client.Connect(strMailHost, intMailPort, If(blnMailSSL, If(intMailPort = 465, SecureSocketOptions.SslOnConnect, SecureSocketOptions.StartTls), SecureSocketOptions.None))
+                        client.Authenticate(strMailUser, strMailPASS)
+                        client.Send(newMail)
+                        client.Disconnect(True)
+                    End Using
 
                     'Mail versenden
                     TextBox_SupportStatus.BackColor = Color.LightGreen
@@ -348,27 +359,9 @@ Partial Public Class Form1
 
                     My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\" & "LANDANIX-CH-Taskbar" & "-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[TicketSend] " & strTicketName & " (" & Priority & ")[" & strLic & "]<" & TextBox_SupportBetreff.Text & "> [/TicketSend]" & vbNewLine, True)
 
-                    'Zurücksetzten
-                    RichTextBox_SupportKommentar.Clear()
-                    ListBox_SupportAttachemnts.Items.Clear()
-
-                    For i = 0 To CheckedListBox_SupportArt.Items.Count - 1
-                        CheckedListBox_SupportArt.SetItemChecked(i, False)
-                    Next
-                    For i = 0 To CheckedListBox_SupportArtZentrale.Items.Count - 1
-                        CheckedListBox_SupportArtZentrale.SetItemChecked(i, False)
-                    Next
-                    For i = 0 To CheckedListBox_SupportBereitsKontrolliert.Items.Count - 1
-                        CheckedListBox_SupportBereitsKontrolliert.SetItemChecked(i, False)
-                    Next
-
-                    TextBox_SupportAnsprechperson.Clear()
-                    TextBox_SupportErreichbar.Clear()
-                    TextBox_SupportBetreff.Clear()
-
-                    ' Read by the server log below, together with the cleared LogTicketNr.
+                    ' Read by the server log below, which still reads the sent ticket's fields; the
+                    ' form is reset after it.
                     blnLogSendTicket = True
-                    LogTicketNr = ""
                 Catch ex As Exception
                     blnLogSendTicket = False
                     MsgBox(ex.Message)
@@ -434,6 +427,28 @@ Partial Public Class Form1
             Catch ex As Exception
                 My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\" & "LANDANIX-CH-Taskbar" & "-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[SendTicketLog] " & vbNewLine & ex.Message & vbNewLine & "[/SendTicketLog]" & vbNewLine, True)
             End Try
+
+            'Zurücksetzten, once the sent ticket is reported
+            If blnLogSendTicket = True Then
+                RichTextBox_SupportKommentar.Clear()
+                ListBox_SupportAttachemnts.Items.Clear()
+
+                For i = 0 To CheckedListBox_SupportArt.Items.Count - 1
+                    CheckedListBox_SupportArt.SetItemChecked(i, False)
+                Next
+                For i = 0 To CheckedListBox_SupportArtZentrale.Items.Count - 1
+                    CheckedListBox_SupportArtZentrale.SetItemChecked(i, False)
+                Next
+                For i = 0 To CheckedListBox_SupportBereitsKontrolliert.Items.Count - 1
+                    CheckedListBox_SupportBereitsKontrolliert.SetItemChecked(i, False)
+                Next
+
+                TextBox_SupportAnsprechperson.Clear()
+                TextBox_SupportErreichbar.Clear()
+                TextBox_SupportBetreff.Clear()
+
+                LogTicketNr = ""
+            End If
 
 
         Else

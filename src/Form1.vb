@@ -67,14 +67,15 @@ Partial Public Class Form1
             End If
         End If
 
-        My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", "========================" & DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "LANDANIX-CH-Taskbar Closed========================" & vbCrLf, True)
+        If e.Cancel = False Then My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", "========================" & DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "LANDANIX-CH-Taskbar Closed========================" & vbCrLf, True)
 
     End Sub
 
     Public Shared Function CurrentDomain_AssemblyResolve(sender As Object, args As ResolveEventArgs) As System.Reflection.Assembly
         Dim assemblyToResolve As String = args.Name 'The string of the assembly to be resolved
 
-        For Each dll As FileInfo In New DirectoryInfo("LANDANIX-CH-Taskbar/DLL").GetFiles()
+        ' The folder beside the exe that Form1_Load fills, whatever the working directory is.
+        For Each dll As FileInfo In New DirectoryInfo(appPath & "\LANDANIX-CH-Taskbar\DLL").GetFiles()
 
             If dll.Name = assemblyToResolve.Split(","c)(0) & ".dll" Then
 

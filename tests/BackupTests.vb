@@ -14,7 +14,20 @@ Module BackupTests
     Public Sub BackupAllSavesUserDatabasesAndInstallationByTheRulesAndReports()
         Dim app As String = Install()
         Dim form As Form1 = StartForm()
-        Dim entries As String() = RunBackup(form)
+        ' An administrator starts it on TOOLS, where Backup_TextBox shows the progress. The
+        ' workers must leave the form's controls to the UI thread, and the check for that stays
+        ' on: a shown control set from a worker throws and breaks the backup.
+        form.Admin_TextBox.Text = "<admin-password>"
+        form.Tab_Main.SelectedTab = form.Tab_TOOLS
+        Control.CheckForIllegalCrossThreadCalls = True
+        Dim entries As String(), checkStaysOn As Boolean
+        Try
+            entries = RunBackup(form)
+            checkStaysOn = Control.CheckForIllegalCrossThreadCalls
+        Finally
+            Control.CheckForIllegalCrossThreadCalls = False
+        End Try
+        Check(checkStaysOn AndAlso Not ProgramLog(app).Contains("Cross-thread") AndAlso form.Backup_TextBox.Text.StartsWith("Backup2Zip Finish"), "no cross-thread access: " & ProgramLog(app))
         Dim has = Function(name As String) entries.Contains(name)
         Dim listing As String = String.Join(", ", entries)
         Check(has("BackupDBs/sr.db.BAKCH") AndAlso has("BackupDBs/mk.dx.BAKCH") AndAlso has("BackupDBs/MKBASE.BAKCH") AndAlso has("BackupDBs/SrStat.db.BAKCH"), "user databases backed up: " & listing)

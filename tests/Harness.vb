@@ -24,12 +24,13 @@ Module Harness
     End Property
 
     ''' <summary>A new sample installation in a folder of its own (in capitals, as the program
-    ''' upper-cases the path of LANDANIX.exe); the program's appPath points there.</summary>
-    Public Function Install(Optional withCfg As Boolean = True) As String
+    ''' upper-cases the path of LANDANIX.exe; suffix ends its name); the program's appPath points
+    ''' there.</summary>
+    Public Function Install(Optional withCfg As Boolean = True, Optional suffix As String = "") As String
         Count += 1
-        Dim app As String = "/SRCHTEST/T" & Count.ToString("00")
+        Dim app As String = "/SRCHTEST/T" & Count.ToString("00") & suffix
         If Directory.Exists(app) Then Directory.Delete(app, True)
-        Dim setup As Process = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(Repo, "stubs", "standins") & """ install " & app) With {.UseShellExecute = False})
+        Dim setup As Process = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(Repo, "stubs", "standins") & """ install """ & app & """") With {.UseShellExecute = False})
         setup.WaitForExit()
         If Not withCfg Then File.Delete(app & "/LANDANIX-CH-Taskbar/LANDANIX-CH-Taskbar-CFG.txt")
         Variables.appPath = app

@@ -44,6 +44,8 @@ Module ServerTests
         For Each dll In {"License.txt", "MailKit.dll", "MimeKit.dll", "System.Buffers.dll"}
             Check(File.Exists(app & "/LANDANIX-CH-Taskbar/DLL/" & dll), dll & " fetched")
         Next
+        ' The working directory here is the tests' folder, not the installation.
+        Check(Form1.CurrentDomain_AssemblyResolve(Nothing, New ResolveEventArgs("MimeKit, Version=4.18.0.0, Culture=neutral")) IsNot Nothing AndAlso ProgramLog(app).Contains("[AssemblyLoad]"), "a missing assembly is loaded from the fetched DLLs")
         Check(Variables.URL_SUPPORT_FR = "https://vendor.example/fr/support", "URL list read: " & Variables.URL_SUPPORT_FR)
         Check(form.Label_GetLic.Text = "CH-1234-AB", "licence: " & form.Label_GetLic.Text)
         Check(form.Label_GetPcName.Text = Net.Dns.GetHostName(), "PC name")

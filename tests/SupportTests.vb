@@ -47,6 +47,10 @@ Module SupportTests
         Dialogs.FileToChoose = Variables.appPath & "/start.bat"
         form.Button_SupportAttachments.PerformClick()
         Check(Dialogs.Said("Es können keine .BAT Dateien Vesendet werden") AndAlso form.ListBox_SupportAttachemnts.Items.Count = 0, "a .bat is refused")
+        Dialogs.Messages.Clear()
+        Dialogs.FileToChoose = """" & Variables.appPath & "/Kasse.xml"" """ & Variables.appPath & "/start.bat"""
+        form.Button_SupportAttachments.PerformClick()
+        Check(Dialogs.Said("Es können keine .BAT Dateien Vesendet werden") AndAlso form.ListBox_SupportAttachemnts.Items.Count = 0, "a .bat chosen after an .xml is refused too")
         Dialogs.FileToChoose = Variables.appPath & "/Kasse.xml"
         form.Button_SupportAttachments.PerformClick()
         Check(form.ListBox_SupportAttachemnts.Items.Count = 1, "an .xml is added")
@@ -75,8 +79,20 @@ Module SupportTests
         Check(mail.Contains("Subject: Supportanfrage(Hoch)[1234]<Kasse startet nicht>"), "subject with priority, licence and subject")
         Check(mail.Contains(".rtf") AndAlso mail.Contains(".zip") AndAlso mail.Contains("info@muster-sport.example"), "ticket, attachments zip and the customer's address")
         Check(form.RichTextBox_SupportKommentar.Text = "" AndAlso form.TextBox_SupportAnsprechperson.Text = "" AndAlso form.CheckedListBox_SupportArt.CheckedItems.Count = 0, "the form is reset")
-        Check(Reports().Contains("LOG/LOG_Ticket.php ") AndAlso Reports().TrimEnd().EndsWith(";True"), "reported as sent")
+        Dim report As String = Reports().TrimEnd().Split({vbLf}, StringSplitOptions.None).Last()
+        Check(report.StartsWith("LOG/LOG_Ticket.php ") AndAlso report.EndsWith(";True"), "reported as sent: " & report)
+        Check(System.Text.RegularExpressions.Regex.IsMatch(report, "^LOG/LOG_Ticket\.php \d{8}_\d{6};1234;") AndAlso report.Contains(";Hans Meier;") AndAlso report.Contains(";Kasse startet nicht;LANDANIX funktioniert nicht mehr//;"), "the report has the ticket's number, contact, subject and type: " & report)
         Check(Directory.GetFiles(Variables.appPath & "/LANDANIX-CH-Taskbar/Ticket", "Ticket_*.rtf").Length = 1, "the ticket is kept")
+    End Sub
+
+    Public Sub AWrongMailPortIsShownAndTheTicketReportedAsNotSent()
+        Dim form As Form1 = EnterSupport()
+        form.TextBox_MailPort.Text = ""
+        form.TextBox_SupportAnsprechperson.Text = "Hans Meier"
+        form.RichTextBox_SupportKommentar.Text = "Der Drucker druckt keine Belege mehr."
+        form.Button_SupportSend.PerformClick()
+        Check(ProgramLog(Variables.appPath).Contains("[SendTicket]") AndAlso Dialogs.Messages.Count = 1 AndAlso Not Dialogs.Said("verschickt"), "the error is logged and shown: " & String.Join(";", Dialogs.Messages))
+        Check(Reports().TrimEnd().EndsWith(";False") AndAlso form.TextBox_SupportAnsprechperson.Text = "Hans Meier", "reported as not sent, and the form is kept")
     End Sub
 
     Public Sub WithoutTheServerTheTicketSaysSo()

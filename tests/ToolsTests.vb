@@ -52,9 +52,11 @@ Module ToolsTests
     End Sub
 
     Public Sub IftpFetchesNewTxtFilesSkipsKnownOnesAndStartsTheConverter()
-        Dim app As String = Install()
+        ' A space in the installation's path must not split the converter's command line.
+        Dim app As String = Install(suffix:=" IFTP")
         Directory.CreateDirectory(app & "/LANDANIX-CH-Taskbar/IFTP/Processed/Error")
         File.WriteAllText(app & "/LANDANIX-CH-Taskbar/IFTP/Processed/Auftrag_1002.txt", "schon verarbeitet")
+        File.WriteAllText(app & "/LANDANIX-CH-Taskbar/IFTP/Processed/Error/Alt_Auftrag_1001.txt", "ein anderer Auftrag")
         Dim form As Form1 = StartForm()
         form.Tab_Main.SelectedTab = form.Tab_TOOLS
         Check(form.cmdPriretroFlex.Visible, "IFTP shown for the flexs server")
@@ -65,6 +67,11 @@ Module ToolsTests
         Check(Pump(Function() File.Exists(app & "/HostPrograms.log") AndAlso File.ReadAllText(app & "/HostPrograms.log").Contains("Pdf2SrFlex.exe"), 15), "Pdf2SrFlex started")
         Check(Pump(Function() File.Exists(app & "/LANDANIX-CH-Taskbar/IFTP/Processed/Auftrag_1001.txt"), 15), "converter took the new file")
         Check(File.ReadAllText(app & "/LANDANIX-CH-Taskbar/IFTP/Processed/Auftrag_1002.txt") = "schon verarbeitet", "the known file stays as it was")
+        Directory.CreateDirectory(Path.Combine(StandInData, "ftp/ftp.Neu"))
+        File.WriteAllText(Path.Combine(StandInData, "ftp/ftp.Neu/Auftrag_2001.txt"), "Auftrag 3")
+        form.Pfad_IFTP_TextBox.Text = "ftp://b1.flexs.example:2121/ftp.Neu/"
+        form.cmdPriretroFlex.PerformClick()
+        Check(ProgramLog(app).Contains("Downloaded: Auftrag_2001.txt"), "a folder named ftp.* keeps its address: " & ProgramLog(app))
     End Sub
 
     Public Sub FtpUploadSendsTheChosenFile()

@@ -23,10 +23,25 @@ Module WorkbookTests
         Check(Reports().Contains("LOG/Log_XLS.php") AndAlso Reports().Contains("CH-1234-AB||" & Net.Dns.GetHostName() & "||Zeiterfassung_Mitarbeiter.xlsx"), "template download reported")
     End Sub
 
+    ''' <summary>Runs a statement on the SQL Server stand-in's database sr.db.</summary>
+    Private Sub Sql(statement As String)
+        Using connection As New Data.SqlClient.SqlConnection("Server=127.0.0.1;Database=sr.db;User Id=sa;Password=;")
+            connection.Open()
+            Using command As New Data.SqlClient.SqlCommand(statement, connection)
+                command.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
     Public Sub ProcessEinteilungWritesOpenOrdersWithEffortStaffAndDates()
         Dim app As String = Install()
         Dim form As Form1 = StartForm()
         form.Tab_Main.SelectedTab = form.Tab_TOOLS
+        Dim running As Integer = Microsoft.Office.Interop.Excel.Application.Running
+        Variables.ServerURL = "http://127.0.0.1:9/SR/SR-CH-Taskbar/"
+        form.cmdProcessEinteilung.PerformClick()
+        Variables.ServerURL = "http://updates.example/SR/SR-CH-Taskbar/"
+        Check(Dialogs.Said("Process_Mitarbeiter.xlsx wurde nicht gefunden") AndAlso Microsoft.Office.Interop.Excel.Application.Running = running, "without the template: said so, and no Excel is left running")
         form.cmdProcessEinteilung.PerformClick()
         Dim file As String = app & "/LANDANIX-CH-Taskbar/Process_Mitarbeiter.xlsx"
         Check(ProgramLog(app).Contains("[Process_Mitarbeiter.xlsx_Close] TRUE"), "saved: " & ProgramLog(app))
@@ -38,6 +53,16 @@ Module WorkbookTests
         Dim staff As IXLWorksheet = Sheet(file, "Mitarbeiter")
         Check(staff.Cell(1, 1).GetString() = "Berger Lea" AndAlso staff.Cell(2, 1).GetString() = "Zbinden Urs" AndAlso staff.Cell(3, 1).IsEmpty(), "staff without Administrator and cga")
         Check(Sheet(file, "Datum").Cell(1, 1).GetDateTime() = Today AndAlso Sheet(file, "Datum").Cell(60, 1).GetDateTime() = Today.AddDays(59), "60 dates from today")
+
+        ' The customer of V-1001 has been deleted: its order has none, and V-1002 keeps its own.
+        Sql("UPDATE Vorgang SET Kunde_ID = 9 WHERE Vorgang_ID = 1")
+        Try
+            form.cmdProcessEinteilung.PerformClick()
+        Finally
+            Sql("UPDATE Vorgang SET Kunde_ID = 1 WHERE Vorgang_ID = 1")
+        End Try
+        orders = Sheet(file, "SrProcess")
+        Check(orders.Cell(2, 3).GetString() = "V-1001" AndAlso orders.Cell(2, 2).IsEmpty() AndAlso orders.Cell(3, 2).GetString() = "Rochat Anne" AndAlso orders.Cell(3, 1).GetString() = "K-502", "each customer on its own order: " & orders.Cell(2, 2).GetString())
     End Sub
 
     Public Sub ProcessEinteilungKeepsAssignmentsAndLightOwnBranchFilters()
@@ -51,13 +76,18 @@ Module WorkbookTests
         form.cmdProcessEinteilung.PerformClick()
         Dim file As String = app & "/LANDANIX-CH-Taskbar/Process_Mitarbeiter_Light.xlsx"
         Check(IO.File.Exists(file) AndAlso Not IO.File.Exists(app & "/LANDANIX-CH-Taskbar/Process_Mitarbeiter.xlsx"), "the Light template is used")
+        ' The last run listed the order V-10010 (since closed) before V-1001, each assigned.
         Using book As New XLWorkbook(file)
-            book.Worksheet("SrProcess").Cell(2, 8).Value = "Berger Lea"
+            Dim sheet As IXLWorksheet = book.Worksheet("SrProcess")
+            sheet.Cell(2, 3).Value = "V-10010"
+            sheet.Cell(2, 8).Value = "Zbinden Urs"
+            sheet.Cell(3, 3).Value = "V-1001"
+            sheet.Cell(3, 8).Value = "Berger Lea"
             book.Save()
         End Using
         form.cmdProcessEinteilung.PerformClick()
         Dim orders As IXLWorksheet = Sheet(file, "SrProcess")
         Check(orders.Cell(2, 3).GetString() = "V-1001" AndAlso orders.Cell(3, 3).IsEmpty(), "only the licence's branch (1234)")
-        Check(orders.Cell(2, 8).GetString() = "Berger Lea", "the assignment survives the rebuild")
+        Check(orders.Cell(2, 8).GetString() = "Berger Lea", "the order's own assignment survives the rebuild: " & orders.Cell(2, 8).GetString())
     End Sub
 End Module

@@ -7,9 +7,25 @@ Namespace Microsoft.Office.Interop.Excel
     Public Class Application
         Public ReadOnly Property Workbooks As New Workbooks
 
+        ''' <summary>The instances made and not quit yet: each would be an Excel process left
+        ''' running.</summary>
+        Public Shared Property Running As Integer
+        Private _quit As Boolean
+
+        Public Sub New()
+            Running += 1
+        End Sub
+
         Public Sub Quit()
+            If Not _quit Then Running -= 1
+            _quit = True
         End Sub
     End Class
+
+    Public Enum XlLookAt
+        xlWhole = 1
+        xlPart = 2
+    End Enum
 
     Public Class Workbooks
         Public Function Open(Filename As String) As Workbook
@@ -202,14 +218,16 @@ Namespace Microsoft.Office.Interop.Excel
             Next
         End Sub
 
-        ''' <summary>The first cell, row by row, whose text is What ("" finds the first empty cell); Nothing when none is.</summary>
-        Public Function Find(What As Object) As Range
+        ''' <summary>The first cell, row by row, whose text holds What, or is What with xlWhole, case
+        ''' ignored as Excel does ("" finds the first empty cell); Nothing when none is.</summary>
+        Public Function Find(What As Object, Optional LookAt As XlLookAt = XlLookAt.xlPart) As Range
             Dim text As String = If(What Is Nothing, "", What.ToString())
             Dim columnEnd As Integer = LastColumn
             For r = _top To LastRow
                 For c = _left To columnEnd
                     Dim v As Object = CellValue(_sheet.Cell(r, c))
-                    If If(v Is Nothing, "", v.ToString()) = text Then Return New Range(_sheet, r, c, r, c)
+                    Dim cell As String = If(v Is Nothing, "", v.ToString())
+                    If If(text = "" OrElse LookAt = XlLookAt.xlWhole, String.Equals(cell, text, StringComparison.OrdinalIgnoreCase), cell.IndexOf(text, StringComparison.OrdinalIgnoreCase) >= 0) Then Return New Range(_sheet, r, c, r, c)
                 Next
             Next
             Return Nothing
