@@ -197,5 +197,8 @@ Partial Class Form1
     Friend WithEvents FTP_Upload_Label As Label
     Friend WithEvents FTP_Upload_Button As Button
     Friend WithEvents FTP_Upload_TextBox As TextBox
+    Friend WithEvents Label_PriretroFLEX As Label
+    Friend WithEvents cmdPriretroFlex As Button
+    Friend WithEvents TextBox_PriretroFlex As TextBox
 
 End Class
