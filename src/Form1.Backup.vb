@@ -516,7 +516,7 @@ Partial Public Class Form1
     ''' The path with Windows separators, as the backup rules are written.
     ''' </summary>
     Private Shared Function WinPath(path As String) As String
-        Return path.Replace(System.IO.Path.DirectorySeparatorChar, Global.Microsoft.VisualBasic.ChrW(92))
+        Return path.Replace(System.IO.Path.DirectorySeparatorChar, "\"c)
     End Function
 
 #End Region

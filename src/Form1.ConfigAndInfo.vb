@@ -17,7 +17,7 @@ Partial Public Class Form1
             ' The file is appPath\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-CFG.txt. If it is missing or
             ' unreadable, nothing below runs: the Catch logs the error and the function returns
             ' False.
-            Dim str As String = File.ReadAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-CFG.txt")
+            Dim str As String = File.ReadAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-CFG.txt")
 
             ' These three boxes are fixed here whatever the file says. The `<AutoSave>`,
             ' `<BackupAll>` and `<BackupStandard>` values written by Save_CFG are not read back,
@@ -138,14 +138,14 @@ Partial Public Class Form1
             If SR_EXE_Tag.Groups.Count = 2 And SR_EXE_Tag.Groups(1).Value.Length > 1 Then
                 SR_EXE_TextBox.Text = SR_EXE_Tag.Groups(1).Value
             Else
-                SR_EXE_TextBox.Text = appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX.exe"
+                SR_EXE_TextBox.Text = appPath & "\LANDANIX.exe"
             End If
 
             Dim Teamviewer_EXE_Tag = Regex.Match(str, "<Teamviewer_EXE\b[^>]*>(.*?)</Teamviewer_EXE>")
             If Teamviewer_EXE_Tag.Groups.Count = 2 And Teamviewer_EXE_Tag.Groups(1).Value.Length > 1 Then
                 Teamviewer_EXE_TextBox.Text = Teamviewer_EXE_Tag.Groups(1).Value
             Else
-                Teamviewer_EXE_TextBox.Text = appPath & Global.Microsoft.VisualBasic.ChrW(92) & "SrSupportCH.exe"
+                Teamviewer_EXE_TextBox.Text = appPath & "\SrSupportCH.exe"
             End If
 
             Dim Reporter_EXE_Tag = Regex.Match(str, "<Reporter_EXE\b[^>]*>(.*?)</Reporter_EXE>")
@@ -154,14 +154,14 @@ Partial Public Class Form1
             If Reporter_EXE_Tag.Groups.Count = 2 Then
                 Reporter_EXE_TextBox.Text = Reporter_EXE_Tag.Groups(1).Value
             Else
-                Reporter_EXE_TextBox.Text = appPath & Global.Microsoft.VisualBasic.ChrW(92) & "SrReporter.exe"
+                Reporter_EXE_TextBox.Text = appPath & "\SrReporter.exe"
             End If
 
             Dim Inspector_EXE_Tag = Regex.Match(str, "<Inspector_EXE\b[^>]*>(.*?)</Inspector_EXE>")
             If Inspector_EXE_Tag.Groups.Count = 2 Then
                 Inspector_EXE_TextBox.Text = Inspector_EXE_Tag.Groups(1).Value
             Else
-                Inspector_EXE_TextBox.Text = appPath & Global.Microsoft.VisualBasic.ChrW(92) & "SrInspector.exe"
+                Inspector_EXE_TextBox.Text = appPath & "\SrInspector.exe"
             End If
 
             Dim Pfad_FTP_Upload_Tag = Regex.Match(str, "<Pfad_FTP_Upload\b[^>]*>(.*?)</Pfad_FTP_Upload>")
@@ -215,7 +215,7 @@ Partial Public Class Form1
                         IFTP_DETAIL_LOG_CheckBox.Visible = False
                     End If
                 Catch ex As Exception
-                    My.Computer.FileSystem.WriteAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[IFTP]" & vbNewLine & ex.Message & vbNewLine & "[/IFTP]" & vbNewLine, True)
+                    My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[IFTP]" & vbNewLine & ex.Message & vbNewLine & "[/IFTP]" & vbNewLine, True)
                 End Try
             End If
 
@@ -369,10 +369,10 @@ Partial Public Class Form1
             ' Every log write appends (True) to LANDANIX-CH-Taskbar-LOG.txt. The "/" in the timestamp
             ' format is the culture's date separator, so it can appear as another character on
             ' non-English settings.
-            My.Computer.FileSystem.WriteAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[LoadCFG] TRUE [/LoadCFG]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[LoadCFG] TRUE [/LoadCFG]" & vbNewLine, True)
             LoadCFG = True
         Catch ex As Exception
-            My.Computer.FileSystem.WriteAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[LoadCFG]" & vbNewLine & ex.Message & vbNewLine & "[/LoadCFG]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[LoadCFG]" & vbNewLine & ex.Message & vbNewLine & "[/LoadCFG]" & vbNewLine, True)
             LoadCFG = False
         End Try
     End Function
@@ -387,10 +387,10 @@ Partial Public Class Form1
             ' a value holding a line break or its own closing tag would not read back whole
             ' through LoadCFG. Tag order is free, because LoadCFG searches each tag separately.
             ' The trailing "ENDE" is not read by LoadCFG.
-            My.Computer.FileSystem.WriteAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-CFG.txt", "<Process_Mitarbeiter_Alle>" & Nur_Eigene_Filiale_CheckBox.Checked.ToString & "</Process_Mitarbeiter_Alle>" & vbNewLine & "<AutoSave>" & AutoSave_CheckBox.Checked.ToString & "</AutoSave>" & vbNewLine & "<BackupCheckTime>" & TextBox_LastCheckTime.Text & "</BackupCheckTime>" & vbNewLine & "<BackupCheckMount10>" & TextBox_LastCheckMount10.Text & "</BackupCheckMount10>" & vbNewLine & "<BackupCheckMSG>" & TextBox_LastCheckMSG.Text & "</BackupCheckMSG>" & vbNewLine & "<BackupAll>" & BackupAll_CheckBox.Checked.ToString & "</BackupAll>" & vbNewLine & "<BackupStandard>" & BackupStandard_CheckBox.Checked.ToString & "</BackupStandard>" & vbNewLine & "<Process_Mitarbeiter_Light>" & Light_CheckBox.Checked.ToString & "</Process_Mitarbeiter_Light>" & vbNewLine & "<Zeiterfassung_Model_ID>" & Zeiterfassungs_Model_ID_TextBox.Text & "</Zeiterfassung_Model_ID>" & vbNewLine & "<SQL_Instance>" & SQLinstance_TextBox.Text & "</SQL_Instance>" & vbNewLine & "<SQL_Version2014>" & SQL_Version2014_CheckBox.Checked.ToString & "</SQL_Version2014>" & vbNewLine & "<Admin>" & Admin_CheckBox.Checked.ToString & "</Admin>" & vbNewLine & "<TS>" & TS_CheckBox.Checked.ToString & "</TS>" & vbNewLine & "<SR_EXE>" & SR_EXE_TextBox.Text & "</SR_EXE>" & vbNewLine & "<Teamviewer_EXE>" & Teamviewer_EXE_TextBox.Text & "</Teamviewer_EXE>" & vbNewLine & "<Reporter_EXE>" & Reporter_EXE_TextBox.Text & "</Reporter_EXE>" & vbNewLine & "<Inspector_EXE>" & Inspector_EXE_TextBox.Text & "</Inspector_EXE>" & vbNewLine & "<Pdf2SrFlex_EXE>" & Pdf2SrFlex_TextBox.Text & "</Pdf2SrFlex_EXE>" & vbNewLine & "<Pfad_IFTP>" & Pfad_IFTP_TextBox.Text & "</Pfad_IFTP>" & vbNewLine & "<User_IFTP>" & User_IFTP_TextBox.Text & "</User_IFTP>" & vbNewLine & "<Pass_IFTP>" & Pass_IFTP_TextBox.Text & "</Pass_IFTP>" & vbNewLine & "<MSG_Version>" & Label_MSG_Version.Text & "</MSG_Version>" & vbNewLine & "<Backup>" & PfadBackup_TextBox.Text & "</Backup>" & vbNewLine & "<TaskbarSupport>" & TaskbarSupport_CheckBox.Checked.ToString & "</TaskbarSupport>" & vbNewLine & "<TaskbarSupportZentrale>" & TaskbarSupportZentale_CheckBox.Checked.ToString & "</TaskbarSupportZentrale>" & vbNewLine & "<Firma>" & TextBox_SupportFirma.Text & "</Firma>" & vbNewLine & "<EMail>" & TextBox_SupportEMail.Text & "</EMail>" & vbNewLine & "<Telefon>" & TextBox_SupportTelefon.Text & "</Telefon>" & vbNewLine & "<TeamviewerID>" & TextBox_SupportTeamviewerID.Text & "</TeamviewerID>" & vbNewLine & "<TeamviewerPW>" & TextBox_SupportTeamviewerPW.Text & "</TeamviewerPW>" & vbNewLine & "<Deutsch>" & CheckBox_Deutsch.Checked.ToString & "</Deutsch>" & vbNewLine & "<Franzoesisch>" & CheckBox_Franzoesisch.Checked.ToString & "</Franzoesisch>" & vbNewLine & "<LowPriority>" & CheckBox_LowPriority.Checked.ToString & "</LowPriority>" & vbNewLine & "<MailOverTeamwox>" & CheckBox_MailTeamwox.Checked.ToString & "</MailOverTeamwox>" & vbNewLine & "<MailOverGoogle>" & CheckBox_MailGoogle.Checked.ToString & "</MailOverGoogle>" & vbNewLine & "<MailOverOwn>" & CheckBox_MailOwn.Checked.ToString & "</MailOverOwn>" & vbNewLine & "<SMTPHOST>" & TextBox_MailHost.Text & "</SMTPHOST>" & vbNewLine & "<SMTPPORT>" & TextBox_MailPort.Text & "</SMTPPORT>" & vbNewLine & "<SMTPSSL>" & ComboBox_MailSSL.Text & "</SMTPSSL>" & vbNewLine & "<SMTPUSER>" & TextBox_MailUser.Text & "</SMTPUSER>" & vbNewLine & "<SMTPPASS>" & Encrypt(TextBox_MailPASS.Text) & "</SMTPPASS>" & vbNewLine & "<SMTPFROM>" & TextBox_MailFrom.Text & "</SMTPFROM>" & vbNewLine & "<Pfad_FTP_Upload>" & Pfad_FTP_Upload_TextBox.Text & "</Pfad_FTP_Upload>" & vbNewLine & "<User_FTP_Upload>" & User_FTP_Upload_TextBox.Text & "</User_FTP_Upload>" & vbNewLine & "<Pass_FTP_Upload>" & Pass_FTP_Upload_TextBox.Text & "</Pass_FTP_Upload>" _
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-CFG.txt", "<Process_Mitarbeiter_Alle>" & Nur_Eigene_Filiale_CheckBox.Checked.ToString & "</Process_Mitarbeiter_Alle>" & vbNewLine & "<AutoSave>" & AutoSave_CheckBox.Checked.ToString & "</AutoSave>" & vbNewLine & "<BackupCheckTime>" & TextBox_LastCheckTime.Text & "</BackupCheckTime>" & vbNewLine & "<BackupCheckMount10>" & TextBox_LastCheckMount10.Text & "</BackupCheckMount10>" & vbNewLine & "<BackupCheckMSG>" & TextBox_LastCheckMSG.Text & "</BackupCheckMSG>" & vbNewLine & "<BackupAll>" & BackupAll_CheckBox.Checked.ToString & "</BackupAll>" & vbNewLine & "<BackupStandard>" & BackupStandard_CheckBox.Checked.ToString & "</BackupStandard>" & vbNewLine & "<Process_Mitarbeiter_Light>" & Light_CheckBox.Checked.ToString & "</Process_Mitarbeiter_Light>" & vbNewLine & "<Zeiterfassung_Model_ID>" & Zeiterfassungs_Model_ID_TextBox.Text & "</Zeiterfassung_Model_ID>" & vbNewLine & "<SQL_Instance>" & SQLinstance_TextBox.Text & "</SQL_Instance>" & vbNewLine & "<SQL_Version2014>" & SQL_Version2014_CheckBox.Checked.ToString & "</SQL_Version2014>" & vbNewLine & "<Admin>" & Admin_CheckBox.Checked.ToString & "</Admin>" & vbNewLine & "<TS>" & TS_CheckBox.Checked.ToString & "</TS>" & vbNewLine & "<SR_EXE>" & SR_EXE_TextBox.Text & "</SR_EXE>" & vbNewLine & "<Teamviewer_EXE>" & Teamviewer_EXE_TextBox.Text & "</Teamviewer_EXE>" & vbNewLine & "<Reporter_EXE>" & Reporter_EXE_TextBox.Text & "</Reporter_EXE>" & vbNewLine & "<Inspector_EXE>" & Inspector_EXE_TextBox.Text & "</Inspector_EXE>" & vbNewLine & "<Pdf2SrFlex_EXE>" & Pdf2SrFlex_TextBox.Text & "</Pdf2SrFlex_EXE>" & vbNewLine & "<Pfad_IFTP>" & Pfad_IFTP_TextBox.Text & "</Pfad_IFTP>" & vbNewLine & "<User_IFTP>" & User_IFTP_TextBox.Text & "</User_IFTP>" & vbNewLine & "<Pass_IFTP>" & Pass_IFTP_TextBox.Text & "</Pass_IFTP>" & vbNewLine & "<MSG_Version>" & Label_MSG_Version.Text & "</MSG_Version>" & vbNewLine & "<Backup>" & PfadBackup_TextBox.Text & "</Backup>" & vbNewLine & "<TaskbarSupport>" & TaskbarSupport_CheckBox.Checked.ToString & "</TaskbarSupport>" & vbNewLine & "<TaskbarSupportZentrale>" & TaskbarSupportZentale_CheckBox.Checked.ToString & "</TaskbarSupportZentrale>" & vbNewLine & "<Firma>" & TextBox_SupportFirma.Text & "</Firma>" & vbNewLine & "<EMail>" & TextBox_SupportEMail.Text & "</EMail>" & vbNewLine & "<Telefon>" & TextBox_SupportTelefon.Text & "</Telefon>" & vbNewLine & "<TeamviewerID>" & TextBox_SupportTeamviewerID.Text & "</TeamviewerID>" & vbNewLine & "<TeamviewerPW>" & TextBox_SupportTeamviewerPW.Text & "</TeamviewerPW>" & vbNewLine & "<Deutsch>" & CheckBox_Deutsch.Checked.ToString & "</Deutsch>" & vbNewLine & "<Franzoesisch>" & CheckBox_Franzoesisch.Checked.ToString & "</Franzoesisch>" & vbNewLine & "<LowPriority>" & CheckBox_LowPriority.Checked.ToString & "</LowPriority>" & vbNewLine & "<MailOverTeamwox>" & CheckBox_MailTeamwox.Checked.ToString & "</MailOverTeamwox>" & vbNewLine & "<MailOverGoogle>" & CheckBox_MailGoogle.Checked.ToString & "</MailOverGoogle>" & vbNewLine & "<MailOverOwn>" & CheckBox_MailOwn.Checked.ToString & "</MailOverOwn>" & vbNewLine & "<SMTPHOST>" & TextBox_MailHost.Text & "</SMTPHOST>" & vbNewLine & "<SMTPPORT>" & TextBox_MailPort.Text & "</SMTPPORT>" & vbNewLine & "<SMTPSSL>" & ComboBox_MailSSL.Text & "</SMTPSSL>" & vbNewLine & "<SMTPUSER>" & TextBox_MailUser.Text & "</SMTPUSER>" & vbNewLine & "<SMTPPASS>" & Encrypt(TextBox_MailPASS.Text) & "</SMTPPASS>" & vbNewLine & "<SMTPFROM>" & TextBox_MailFrom.Text & "</SMTPFROM>" & vbNewLine & "<Pfad_FTP_Upload>" & Pfad_FTP_Upload_TextBox.Text & "</Pfad_FTP_Upload>" & vbNewLine & "<User_FTP_Upload>" & User_FTP_Upload_TextBox.Text & "</User_FTP_Upload>" & vbNewLine & "<Pass_FTP_Upload>" & Pass_FTP_Upload_TextBox.Text & "</Pass_FTP_Upload>" _
             & vbNewLine & "ENDE", False)
 
-            My.Computer.FileSystem.WriteAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[Save_CFG] TRUE [/Save_CFG]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[Save_CFG] TRUE [/Save_CFG]" & vbNewLine, True)
             ' Uebersetzung runs only once AppStart is True, so a save made before that point does
             ' not trigger it.
             If AppStart = True Then
@@ -399,7 +399,7 @@ Partial Public Class Form1
             Return True
 
         Catch ex As Exception
-            My.Computer.FileSystem.WriteAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[Save_CFG]" & vbNewLine & ex.Message & vbNewLine & "[/Save_CFG]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[Save_CFG]" & vbNewLine & ex.Message & vbNewLine & "[/Save_CFG]" & vbNewLine, True)
             Return False
         End Try
 
@@ -459,10 +459,10 @@ Partial Public Class Form1
             Label_GetPcName.Text = Dns.GetHostName()
             ' The host name is fetched a second time to fill Backup_PCName as well as the label.
             Backup_PCName = Dns.GetHostName()
-            My.Computer.FileSystem.WriteAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[GetPcName] TRUE [/GetPcName]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[GetPcName] TRUE [/GetPcName]" & vbNewLine, True)
             GetPcName = True
         Catch ex As Exception
-            My.Computer.FileSystem.WriteAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[GetPcName]" & vbNewLine & ex.Message & vbNewLine & "[/GetPcName]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[GetPcName]" & vbNewLine & ex.Message & vbNewLine & "[/GetPcName]" & vbNewLine, True)
             GetPcName = False
         End Try
     End Function
@@ -484,10 +484,10 @@ Partial Public Class Form1
                     Exit For
                 End If
             Next
-            My.Computer.FileSystem.WriteAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[GetIp] TRUE [/GetIp]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[GetIp] TRUE [/GetIp]" & vbNewLine, True)
             GetIp = True
         Catch ex As Exception
-            My.Computer.FileSystem.WriteAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[GetIp]" & vbNewLine & ex.Message & vbNewLine & "[/GetIp]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[GetIp]" & vbNewLine & ex.Message & vbNewLine & "[/GetIp]" & vbNewLine, True)
             GetIp = False
         End Try
     End Function
@@ -506,10 +506,10 @@ Partial Public Class Form1
                 System.Threading.Thread.CurrentThread.Priority = System.Threading.ThreadPriority.Normal
                 System.Diagnostics.Process.GetCurrentProcess.PriorityClass = ProcessPriorityClass.Normal
             End If
-            My.Computer.FileSystem.WriteAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[ProcessPriority] " & System.Threading.Thread.CurrentThread.Priority.ToString & " [/ProcessPriority]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[ProcessPriority] " & System.Threading.Thread.CurrentThread.Priority.ToString & " [/ProcessPriority]" & vbNewLine, True)
             ProcessPriority = True
         Catch ex As Exception
-            My.Computer.FileSystem.WriteAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[ProcessPriority]" & vbNewLine & ex.Message & vbNewLine & "[/ProcessPriority]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[ProcessPriority]" & vbNewLine & ex.Message & vbNewLine & "[/ProcessPriority]" & vbNewLine, True)
             ProcessPriority = False
         End Try
     End Function
@@ -522,10 +522,10 @@ Partial Public Class Form1
             Label_GetWinversion.Text = My.Computer.Info.OSFullName & " / " & My.Computer.Info.OSVersion & " / " & My.Computer.Info.OSPlatform
             ' Unlike the other helpers, this log line records the value itself rather than only
             ' TRUE.
-            My.Computer.FileSystem.WriteAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[GetWinversion] " & Label_GetWinversion.Text & " [/GetWinversion]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[GetWinversion] " & Label_GetWinversion.Text & " [/GetWinversion]" & vbNewLine, True)
             GetWinversion = True
         Catch ex As Exception
-            My.Computer.FileSystem.WriteAllText(appPath & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar" & Global.Microsoft.VisualBasic.ChrW(92) & "LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[GetWinversion]" & vbNewLine & ex.Message & vbNewLine & "[/GetWinversion]" & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[GetWinversion]" & vbNewLine & ex.Message & vbNewLine & "[/GetWinversion]" & vbNewLine, True)
             GetWinversion = False
         End Try
     End Function
