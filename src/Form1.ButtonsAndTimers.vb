@@ -442,7 +442,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub cmdPriretroFlex_Click(sender As Object, e As EventArgs) Handles cmdPriretroFlex.Click, cmdIntersportFlex.Click
-        If DowsnloadIFTP() = True Then
+        If DownloadIFTP() = True Then
         End If
 
     End Sub

@@ -39,7 +39,7 @@ Partial Public Class Form1
     ''' can still mean some files are missing. False means the folders, listing or converter start
     ''' failed.
     ''' </summary>
-    Private Function DowsnloadIFTP() As Boolean
+    Private Function DownloadIFTP() As Boolean
         Try
             ' All three folders must exist before the Directory.GetFiles lookups below, which
             ' throw on a missing folder.
