@@ -333,7 +333,6 @@ Partial Public Class Form1
                     Next
 
                     If In_Wl = True Then
-                        Dim Pfad As String = Path
                         Dim Datei As String = IO.Path.GetFileName(Path)
                         ' Strips appPath to get the folder relative to it. appPath "C:\App" and
                         ' folder "C:\App\Cfg\X" give "\Cfg\X", so the copy goes to
@@ -342,7 +341,7 @@ Partial Public Class Form1
                         ' folder "\LANDANIX\LANDANIX-CH-Taskbar" gives "\LANDANIX-CH-Taskbar".
                         Dim Untervz As String = Replace(WinPath(System.IO.Path.GetDirectoryName(Path)), appPath, "", 1, 1)
 
-                        Dim Quelldat As String = Pfad
+                        Dim Quelldat As String = Path
                         Dim Zieldat As String = PfadBackupLic & Untervz & "\" & Datei
                         If Not System.IO.Directory.Exists(PfadBackupLic & Untervz) Then
                             System.IO.Directory.CreateDirectory(PfadBackupLic & Untervz)
@@ -401,11 +400,10 @@ Partial Public Class Form1
 
                                 Next
                                 If In_Wl = True Then
-                                    Dim Pfad As String = Path
                                     Dim Datei As String = IO.Path.GetFileName(Path)
                                     Dim Untervz As String = Replace(WinPath(System.IO.Path.GetDirectoryName(Path)), Ordner, "", 1, 1)
 
-                                    Dim Quelldat As String = Pfad
+                                    Dim Quelldat As String = Path
                                     Dim Zieldat As String = PfadBackupLic & "\BackDir" & Untervz & "\" & Datei
                                     If Not System.IO.Directory.Exists(PfadBackupLic & "\BackDir" & Untervz) Then
                                         System.IO.Directory.CreateDirectory(PfadBackupLic & "\BackDir" & Untervz)
@@ -498,9 +496,9 @@ Partial Public Class Form1
                 ' Backslashes are removed so the root reads as a plain drive name: "C:\" and
                 ' "12.00 GB" give "C: 12.00 GB".
                 info_bac = Replace(ThisDrive & " " & info_bac, "\", "")
-                My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[BackUpInfo] " & info_zip.ToString & " Size / " & numb.ToString & " Files / " & numdZip.ToString & " Entrys / " & info_bac.ToString & " Free [/BackUpInfo]" & vbCrLf, True)
+                My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[BackUpInfo] " & info_zip & " Size / " & numb.ToString & " Files / " & numdZip.ToString & " Entrys / " & info_bac & " Free [/BackUpInfo]" & vbCrLf, True)
                 My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[BackUpStop] True [/BackUpStop]" & vbCrLf, True)
-                OnUi(Sub() Backup_TextBox.Text = "Backup2Zip Finish: " & info_zip.ToString & " Size / " & numb.ToString & " Files / " & numdZip.ToString & " Entrys / " & info_bac & " Free")
+                OnUi(Sub() Backup_TextBox.Text = "Backup2Zip Finish: " & info_zip & " Size / " & numb.ToString & " Files / " & numdZip.ToString & " Entrys / " & info_bac & " Free")
             End If
 
             Return True

@@ -61,7 +61,7 @@ Partial Public Class Form1
             Dim LogTXT As String = LIC & ";" & Backup_PCName & ";" & Backup_Disk & ";" & Backup_Size & ";" & Backup_CopyFiles & ";" & Backup_ZipFiles & ";" & Backup_DauerStunden & ";" & BackupMode & "/" & BackupSets & ";" & TextBox_LastCheckTime.Text & ";" & TextBox_LastCheckMSG.Text & ";" & TextBox_LastCheckMount10.Text
             ' If this call throws, TextBox_LastBackup keeps its old text and only the error is
             ' written to the local log.
-            Dim dwebpage As String = web.DownloadString(ServerURL & "Backup/Log_Backup.php?info=" & LogTXT)
+            web.DownloadString(ServerURL & "Backup/Log_Backup.php?info=" & LogTXT)
             TextBox_LastBackup.Text = Backup_Stop.ToString & " Abgeschlossen: " & BackupSets
 
             My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[BackUpLog] " & LogTXT & " [/BackUpLog]" & vbCrLf, True)
@@ -72,7 +72,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub AutoSave_CheckBox_CheckedChanged(sender As Object, e As EventArgs) Handles AutoSave_CheckBox.CheckedChanged
-        Dim str As Boolean = Save_CFG()
+        Save_CFG()
     End Sub
 
     ''' <summary>
@@ -85,7 +85,7 @@ Partial Public Class Form1
         Else
             BackupStandard_CheckBox.Checked = True
         End If
-        Dim tmpbool As Boolean = Save_CFG()
+        Save_CFG()
     End Sub
 
     Private Sub BackupStandard_CheckBox_CheckedChanged(sender As Object, e As EventArgs) Handles BackupStandard_CheckBox.CheckedChanged
@@ -94,7 +94,7 @@ Partial Public Class Form1
         Else
             BackupAll_CheckBox.Checked = True
         End If
-        Dim tmpbool As Boolean = Save_CFG()
+        Save_CFG()
     End Sub
 
     ''' <summary>
@@ -124,7 +124,7 @@ Partial Public Class Form1
             ' Reads the second line of sr.cfg next to LANDANIX.EXE. The path is upper-cased first
             ' because Replace is case-sensitive. If the file is missing or has fewer than two
             ' lines, the catch below leaves bN4T False and the backup still runs.
-            Dim appPath4tsClient As String = System.IO.File.ReadAllLines(SR_EXE_TextBox.Text.ToUpper.Replace("\LANDANIX.EXE", "\sr.cfg"))(1).TrimEnd("\"c).ToString
+            Dim appPath4tsClient As String = System.IO.File.ReadAllLines(SR_EXE_TextBox.Text.ToUpper.Replace("\LANDANIX.EXE", "\sr.cfg"))(1).TrimEnd("\"c)
             ' The backup is skipped only when sr.cfg points to another folder and TS_CheckBox is
             ' checked.
             If appPath4tsClient.ToUpper <> appPath.ToUpper Then
@@ -180,7 +180,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub TextBox_LastCheck_TextChanged(sender As Object, e As EventArgs) Handles TextBox_LastCheckTime.TextChanged
-        Dim str As Boolean = Save_CFG()
+        Save_CFG()
     End Sub
 
     ''' <summary>
@@ -226,13 +226,12 @@ Partial Public Class Form1
 
 
     Private Sub Button_SupportDateiAnhängen_Click(sender As Object, e As EventArgs) Handles Button_SupportAttachments.Click
-        Dim ofd As New OpenFileDialog
         OpenFileDialog1.InitialDirectory = Application.StartupPath
         OpenFileDialog1.Multiselect = True
         Dim SUBAntwort = OpenFileDialog1.ShowDialog()
         'my antwort beinhaltet nun OK oder CANCEL(Abbrechen)
         If SUBAntwort = Windows.Forms.DialogResult.OK Then ' Wenn OK geklickt wurde
-            Dim definedExtensions As String() = New [String]() _
+            Dim definedExtensions As String() = New String() _
 {".ADE", ".ADP", ".BAT", ".CHM", ".CMD", ".COM", ".CPL", ".DLL", ".DMG", ".EXE", ".HTA", ".INS", ".ISP", ".JAR", ".JS", _
  ".JSE", ".LIB", ".LNK", ".MDE", ".MSC", ".MSI", ".MSP", ".MST", ".NSH", ".PIF", ".SCR", ".SCT", ".SHB", ".SYS", ".VB" _
 , ".VBE", ".VBS", ".VXD", ".WSC", ".WSF", ".WSH", ".CAB"}

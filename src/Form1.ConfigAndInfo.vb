@@ -475,7 +475,7 @@ Partial Public Class Form1
             Dim strIPAddress As Net.IPHostEntry
             Dim i As Net.IPAddress
             strHostName = Dns.GetHostName()
-            strIPAddress = Dns.GetHostEntry((strHostName))
+            strIPAddress = Dns.GetHostEntry(strHostName)
             ' Only the first IPv4 address in the list is shown. With no IPv4 address the label
             ' keeps its old text and the method still returns True.
             For Each i In strIPAddress.AddressList

@@ -50,8 +50,7 @@ Partial Public Class Form1
             TextBox_PriretroFlex.Text = " Download anfordern - Bitte warten"
             Dim request As WebRequest = WebRequest.Create(Pfad_IFTP_TextBox.Text)
             My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[DowsnloadIFTP] OPEN: " & Pfad_IFTP_TextBox.Text & " [/DowsnloadIFTP]" & vbNewLine, True)
-            Dim x As NetworkCredential = New NetworkCredential(User_IFTP_TextBox.Text, Pass_IFTP_TextBox.Text)
-            request.Credentials = x
+            request.Credentials = New NetworkCredential(User_IFTP_TextBox.Text, Pass_IFTP_TextBox.Text)
             My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[DowsnloadIFTP] LOGIN: " & User_IFTP_TextBox.Text & " [/DowsnloadIFTP]" & vbNewLine, True)
             ' NLST returns bare names, one per line, with no size or date, so presence is judged
             ' by name only.
@@ -83,7 +82,7 @@ Partial Public Class Form1
                                         If IFTP_DETAIL_LOG_CheckBox.Checked = True Then My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[DowsnloadIFTP] Exists: " & appPath & "\LANDANIX-CH-Taskbar\IFTP\Processed\Error\" & TXT & " [/DowsnloadIFTP]" & vbNewLine, True)
                                     Else
                                         Try
-                                            TextBox_PriretroFlex.Text = " Try2Download: " & TXT.ToString
+                                            TextBox_PriretroFlex.Text = " Try2Download: " & TXT
                                             If IFTP_DETAIL_LOG_CheckBox.Checked = True Then My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[DowsnloadIFTP]  Try2Download: " & TXT & " [/DowsnloadIFTP]" & vbNewLine, True)
                                             ' Only an address that starts with "ftp." gets the scheme; one that
                                             ' has it already, such as "ftp://ftp.host/", stays as it is.
@@ -106,7 +105,7 @@ Partial Public Class Form1
             TextBox_PriretroFlex.Text = count.ToString & " New Files"
             My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[DowsnloadIFTP] " & count.ToString & " New Files [/DowsnloadIFTP]" & vbNewLine, True)
 
-            Dim txtPathEx = ("""" & Pdf2SrFlex_TextBox.Text & """ """ & appPath & "\LANDANIX-CH-Taskbar\IFTP\\""")
+            Dim txtPathEx = """" & Pdf2SrFlex_TextBox.Text & """ """ & appPath & "\LANDANIX-CH-Taskbar\IFTP\\"""
             ' Wait is False, so this returns at once and the TRUE logged below does not mean
             ' conversion finished. The converter and the folder are quoted, so a space in either
             ' does not split them; the folder's closing backslash is doubled so that it does not
@@ -186,7 +185,7 @@ Partial Public Class Form1
                         My.Computer.Network.DownloadFile(ServerURL & "/XLS/Zeiterfassung_Mitarbeiter.xlsx", appPath & "\LANDANIX-CH-Taskbar\Zeiterfassung_Mitarbeiter.xlsx", Nothing, Nothing, False, 10000, True)
                         ' Set once the file is here, so a failed report below does not hide it.
                         Dl_XLS = True
-                        Dim LogTxt As String = web.DownloadString(ServerURL & "LOG/Log_XLS.php?info=" & Label_MSG_Version.Text & "||" & Label_GetLic.Text & "||" & Label_GetPcName.Text & "||" & "Zeiterfassung_Mitarbeiter.xlsx")
+                        web.DownloadString(ServerURL & "LOG/Log_XLS.php?info=" & Label_MSG_Version.Text & "||" & Label_GetLic.Text & "||" & Label_GetPcName.Text & "||" & "Zeiterfassung_Mitarbeiter.xlsx")
                         My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[Download_Zeiterfassung_Mitarbeiter.xlsx] TRUE [/Zeiterfassung_Mitarbeiter.xlsx]" & vbNewLine, True)
                     Catch ex2 As Exception
                         My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[Download_Zeiterfassung_Mitarbeiter.xlsx]" & vbNewLine & ex2.Message & vbNewLine & "[/Download_Zeiterfassung_Mitarbeiter.xlsx]" & vbNewLine, True)
@@ -233,7 +232,7 @@ Partial Public Class Form1
                     Dim ConnectionStringQ = sServer & SQLServerLoginPW
                     Using connectionr As New SqlConnection(ConnectionStringQ)
                         Dim con As New SqlCommand(sqlConB, connectionr)
-                        con.Parameters.AddWithValue("@Modell_ID", Zeiterfassungs_Model_ID_TextBox.Text.ToString)
+                        con.Parameters.AddWithValue("@Modell_ID", Zeiterfassungs_Model_ID_TextBox.Text)
                         connectionr.Open()
                         Dim readerX As SqlDataReader
                         readerX = con.ExecuteReader()

@@ -78,7 +78,7 @@ Partial Public Class Form1
                         ' Set before the report below, so the downloaded template is opened even
                         ' when the report fails.
                         DownloadXLS_Success = True
-                        Dim Log_Write As String = Variables.web.DownloadString(Variables.ServerURL & "LOG/Log_XLS.php?info=" & Label_MSG_Version.Text & "||" & Label_GetLic.Text & "||" & Label_GetPcName.Text & "||" & XLS_File)
+                        Variables.web.DownloadString(Variables.ServerURL & "LOG/Log_XLS.php?info=" & Label_MSG_Version.Text & "||" & Label_GetLic.Text & "||" & Label_GetPcName.Text & "||" & XLS_File)
                         My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[Download_" & XLS_File & "] TRUE [/Download_" & XLS_File & "]" & vbNewLine, True)
                     Catch ex As Exception
                         My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[Download_" & XLS_File & "]" & vbNewLine & ex.Message & vbNewLine & "[/Download_" & XLS_File & "]" & vbNewLine, True)
@@ -218,7 +218,7 @@ Partial Public Class Form1
                                                     Aufwand_Process += readerModellAW.GetValue(0)
                                                     ' Refresh repaints the status text while the work
                                                     ' runs on the UI thread.
-                                                    TextBox_ProcessEinteilung.Text = "SQL -query_AW: " & Process.ToString & " / " & Aufwand_Process.ToString
+                                                    TextBox_ProcessEinteilung.Text = "SQL -query_AW: " & Process & " / " & Aufwand_Process.ToString
                                                     TextBox_ProcessEinteilung.Refresh()
                                                 End While
                                                 readerModellAW.Close()

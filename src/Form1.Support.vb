@@ -421,7 +421,7 @@ Partial Public Class Form1
                 ' string and are escaped as %0D below.
                 strLogINFO1 = strLogINFO1.Replace(vbLf, "")
 
-                Dim reply As String = web.DownloadString(ServerURL & "LOG/" & "LOG_Ticket.php" & "?info=" & Uri.EscapeDataString(strLogINFO1))
+                web.DownloadString(ServerURL & "LOG/" & "LOG_Ticket.php" & "?info=" & Uri.EscapeDataString(strLogINFO1))
                 My.Computer.FileSystem.WriteAllText(appPath & "\LANDANIX-CH-Taskbar\" & "LANDANIX-CH-Taskbar" & "-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[TicketSendLog] " & "TRUE [/TicketSend]" & vbNewLine, True)
 
             Catch ex As Exception
