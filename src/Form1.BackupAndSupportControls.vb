@@ -100,7 +100,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Does nothing unless auto-save is enabled.
     ''' </summary>
-    Private Sub BackUpAll_Button_Click(sender As Object, e As EventArgs) Handles BackUpNow_Button.Click
+    Private Sub BackUpNow_Button_Click(sender As Object, e As EventArgs) Handles BackUpNow_Button.Click
         If AutoSave_CheckBox.Checked = True Then
             ' A run counts as active while either worker is busy. RunWorkerAsync on a busy worker
             ' throws InvalidOperationException.

@@ -24,7 +24,7 @@ Partial Public Class Form1
             Dim xlWorkBook As Excel.Workbook
             Dim xlWorkSheet As Excel.Worksheet
             Dim range As Excel.Range
-            Dim appPath As String = Path.GetFullPath(Variables.appPath & "\LANDANIX-CH-Taskbar\")
+            Dim filePath As String = Path.GetFullPath(Variables.appPath & "\LANDANIX-CH-Taskbar\")
             Dim XLS_File As String
             If Light_CheckBox.Checked = True Then
                 XLS_File = "Process_Mitarbeiter_Light.xlsx"
@@ -95,7 +95,7 @@ Partial Public Class Form1
             If DownloadXLS_Success = True Then
                 TextBox_ProcessEinteilung.Text = "Open XLS"
                 TextBox_ProcessEinteilung.Refresh()
-                xlWorkBook = xlApp.Workbooks.Open(appPath & XLS_File)
+                xlWorkBook = xlApp.Workbooks.Open(filePath & XLS_File)
 
                 Thread.Sleep(1000)
                 OpenXLS_Success = True
@@ -333,7 +333,7 @@ Partial Public Class Form1
                     My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & vbNewLine & "[SQL -query_Mittarbeiter]" & vbNewLine & ex.Message & vbNewLine & "[/SQL -query_Mittarbeiter]" & vbNewLine, True)
                 End Try
 
-                '3. calculate datum
+                'calculate datum
                 Try
                     TextBox_ProcessEinteilung.Text = "XLS - Datum"
                     TextBox_ProcessEinteilung.Refresh()
@@ -378,7 +378,7 @@ Partial Public Class Form1
                                 xlWorkBook.Close()
                                 xlApp.Quit()
                                 My.Computer.FileSystem.WriteAllText(Variables.appPath & "\LANDANIX-CH-Taskbar\LANDANIX-CH-Taskbar-LOG.txt", DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss ") & "[" & XLS_File & "_Close] TRUE [/" & XLS_File & "_Close]" & vbNewLine, True)
-                                Process.Start(appPath & XLS_File)
+                                Process.Start(filePath & XLS_File)
                                 TextBox_ProcessEinteilung.Text = "FINISH"
                                 TextBox_ProcessEinteilung.Refresh()
                             Else

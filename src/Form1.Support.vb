@@ -512,7 +512,7 @@ Partial Public Class Form1
                 If strStandardError <> "" Then
                     MsgBox("Veuillez remplir vos informations de contact standard sous CFG, de sorte qu'il sera automatiquement inclus dans chaque demande de soutien. Il manque: " & strStandardError)
                     ' Changing the tab raises this handler again, including the internet check.
-                    Tab_Main.SelectTab(4)
+                    Tab_Main.SelectTab(Tab_CFG)
                 End If
 
             End If
@@ -536,7 +536,7 @@ Partial Public Class Form1
 
                 If strStandardError <> "" Then
                     MsgBox("Bitte füllen Sie unter CFG Ihre Standard Kontaktdaten einmal aus - damit diese bei jeder Supportanfrage Automatisch mit übernommen werden. Es fehlen: " & strStandardError)
-                    Tab_Main.SelectTab(4)
+                    Tab_Main.SelectTab(Tab_CFG)
                 End If
 
             End If

@@ -3,7 +3,7 @@ Imports System.IO.Compression
 
 Module BackupTests
     Private Function RunBackup(form As Form1) As String()
-        Click(form, "BackUpAll_Button_Click")
+        Click(form, "BackUpNow_Button_Click")
         Check(Pump(Function() form.TextBox_LastBackup.Text <> "", 120), "the backup finishes")
         Dim zip As String = Variables.appPath & "/LANDANIX-CH-Taskbar/Backup/1234.zip"
         Using archive As ZipArchive = ZipFile.OpenRead(zip)
